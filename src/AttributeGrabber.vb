@@ -1104,5 +1104,13 @@ End_next_:  Me.Controls.Remove(_holdersender)                                   
         End If
         Excel_view_Click()
     End Sub
+    ''' <summary>
+    ''' Opens the table view of the loaded save. Its Return button refreshes this editor.
+    ''' </summary>
+    Private Sub Excel_view_Click()
+        Dim popup As New DataGridPopUp
+        popup.Open_(Attribute_holder, DT_Attributes, Ref_Restriction, ds)
+        popup.Show()
+    End Sub
 
 End Class

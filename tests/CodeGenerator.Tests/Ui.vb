@@ -1,0 +1,158 @@
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the program's forms on one UI thread with its own message loop, and answers the message
+''' boxes, input boxes and file dialogs that a job raises, as a person would.
+''' </summary>
+Public Module Ui
+    Private _marshal As Control
+    Private _pending As IAsyncResult
+    Public ReadOnly Timeout As TimeSpan = TimeSpan.FromSeconds(30)
+
+    Private Sub EnsureStarted()
+        If _marshal IsNot Nothing Then Return
+        Dim ready As New ManualResetEvent(False)
+        Dim t As New Thread(Sub()
+                                _marshal = New Control
+                                _marshal.CreateControl()
+                                Dim h = _marshal.Handle
+                                ready.Set()
+                                Application.Run()
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        ready.WaitOne()
+    End Sub
+
+    ''' <summary>
+    ''' Runs on the UI thread and waits for the result.
+    ''' </summary>
+    Public Function Run(Of T)(f As Func(Of T)) As T
+        EnsureStarted()
+        Return CType(_marshal.Invoke(f), T)
+    End Function
+
+    Public Sub Run(a As Action)
+        EnsureStarted()
+        _marshal.Invoke(a)
+    End Sub
+
+    ''' <summary>
+    ''' Starts an action on the UI thread that may stop on a dialog; Finish waits for its end.
+    ''' </summary>
+    Public Sub Start(a As Action)
+        EnsureStarted()
+        _pending = _marshal.BeginInvoke(a)
+    End Sub
+
+    Public Sub Finish()
+        If Not _pending.AsyncWaitHandle.WaitOne(Timeout) Then Throw New TimeoutException("UI action did not finish; open: " & OpenNames())
+        _marshal.EndInvoke(_pending)
+    End Sub
+
+    Public Function OpenForms() As List(Of Form)
+        For attempt = 1 To 20
+            Try
+                Return Application.OpenForms.Cast(Of Form).ToList()
+            Catch ex As InvalidOperationException
+                Thread.Sleep(20)
+            End Try
+        Next
+        Return New List(Of Form)
+    End Function
+
+    Private Function OpenNames() As String
+        Return String.Join(", ", OpenForms().Select(Function(f) f.GetType().Name & " '" & f.Text & "'"))
+    End Function
+
+    ''' <summary>
+    ''' Waits until an open form fits, and returns it.
+    ''' </summary>
+    Public Function WaitFor(Of T As Form)(Optional fits As Func(Of T, Boolean) = Nothing) As T
+        Dim until As Date = Date.Now + Timeout
+        Do
+            Dim found = OpenForms().OfType(Of T)().Where(Function(f) f.IsHandleCreated AndAlso f.Visible AndAlso (fits Is Nothing OrElse fits(f))).FirstOrDefault()
+            If found IsNot Nothing Then Return found
+            If Date.Now > until Then Throw New TimeoutException("No " & GetType(T).Name & "; open: " & OpenNames())
+            Thread.Sleep(50)
+        Loop
+    End Function
+
+    ''' <summary>
+    ''' Runs an action on the thread of the form.
+    ''' </summary>
+    Public Sub OnForm(f As Control, a As Action)
+        f.Invoke(a)
+    End Sub
+
+    Public Function OnForm(Of T)(f As Control, a As Func(Of T)) As T
+        Return CType(f.Invoke(a), T)
+    End Function
+
+    Private Function IsMessageBox(f As Form) As Boolean
+        Return f.GetType().Name = "MessageBoxForm"
+    End Function
+
+    ''' <summary>
+    ''' Waits for the next message box, presses the button captioned answer and returns its text.
+    ''' </summary>
+    Public Function Answer(Optional answer_ As String = "OK") As String
+        Dim box As Form = WaitFor(Of Form)(AddressOf IsMessageBox)
+        Dim text As String = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+        Press(box, answer_)
+        Return text
+    End Function
+
+    Public Sub Press(f As Control, caption As String)
+        OnForm(f, Sub() FindAll(Of Button)(f).First(Function(b) b.Text.Replace("&", "") = caption).PerformClick())
+        Thread.Sleep(100)
+    End Sub
+
+    ''' <summary>
+    ''' Types a value into the next input box and presses OK.
+    ''' </summary>
+    Public Function Type(value As String) As String
+        Dim box As Form = WaitFor(Of Form)(Function(f) f.GetType() Is GetType(Form) AndAlso FindAll(Of TextBox)(f).Count = 1 AndAlso FindAll(Of Button)(f).Any(Function(b) b.Text = "Cancel"))
+        Dim prompt As String = OnForm(box, Function() FindAll(Of Label)(box).First().Text)
+        OnForm(box, Sub() FindAll(Of TextBox)(box).First().Text = value)
+        Press(box, "OK")
+        Return prompt
+    End Function
+
+    ''' <summary>
+    ''' Chooses a path in the next open or save file dialog.
+    ''' </summary>
+    Public Sub ChooseFile(path As String)
+        Dim dialog As Form = WaitFor(Of Form)(Function(f) f.GetType().Name = "DialogForm")
+        OnForm(dialog, Sub()
+                           FindAll(Of ComboBox)(dialog).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                           FindAll(Of Button)(dialog).First(Function(b) b.Text = "Open" Or b.Text = "Save").PerformClick()
+                       End Sub)
+    End Sub
+
+    Public Function FindAll(Of T As Control)(parent As Control) As List(Of T)
+        Dim found As New List(Of T)
+        For Each c As Control In parent.Controls
+            If TypeOf c Is T Then found.Add(CType(c, T))
+            found.AddRange(FindAll(Of T)(c))
+        Next
+        Return found
+    End Function
+
+    ''' <summary>
+    ''' Closes every open form without prompts, so each test starts from an empty screen.
+    ''' </summary>
+    Public Sub CloseAll()
+        For Each f In OpenForms()
+            Try
+                Dim gen = TryCast(f, Generator)
+                If gen IsNot Nothing Then gen.display_exit_message = False
+                OnForm(f, Sub() f.Dispose())
+            Catch ex As Exception
+            End Try
+        Next
+    End Sub
+End Module
