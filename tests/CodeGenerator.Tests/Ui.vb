@@ -13,6 +13,10 @@ Public Module Ui
 
     Private Sub EnsureStarted()
         If _marshal IsNot Nothing Then Return
+        ' The test runner's application domain names its folder without the closing separator,
+        ' which the program's BaseDirectory & "file" paths need.
+        Dim setup = CType(GetType(AppDomain).GetProperty("SetupInformationNoCopy", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(AppDomain.CurrentDomain), AppDomainSetup)
+        If Not setup.ApplicationBase.EndsWith(IO.Path.DirectorySeparatorChar) Then setup.ApplicationBase &= IO.Path.DirectorySeparatorChar
         Dim ready As New ManualResetEvent(False)
         Dim t As New Thread(Sub()
                                 _marshal = New Control
@@ -23,7 +27,9 @@ Public Module Ui
                             End Sub)
         t.SetApartmentState(ApartmentState.STA)
         t.IsBackground = True
-        t.Start()
+        Using ExecutionContext.SuppressFlow()
+            t.Start()
+        End Using
         ready.WaitOne()
     End Sub
 
@@ -131,6 +137,34 @@ Public Module Ui
                            FindAll(Of ComboBox)(dialog).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
                            FindAll(Of Button)(dialog).First(Function(b) b.Text = "Open" Or b.Text = "Save").PerformClick()
                        End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Raises a control's event as a person's key, click or focus change would.
+    ''' </summary>
+    Public Sub Raise(c As Control, handler As String, args As EventArgs)
+        c.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(c, {args})
+    End Sub
+
+    ''' <summary>
+    ''' Types into a filtered combo box, takes the first entry with Enter and leaves the box.
+    ''' </summary>
+    Public Sub Choose(box As ComboBox, typed As String)
+        box.Text = typed
+        Raise(box, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+        Raise(box, "OnLeave", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' Opens a fresh menu and presses one of its buttons.
+    ''' </summary>
+    Public Sub FromMenu(caption As String)
+        Dim menu As Main_Menu = Run(Function()
+                                        Dim m As New Main_Menu
+                                        m.Show()
+                                        Return m
+                                    End Function)
+        Press(menu, caption)
     End Sub
 
     Public Function FindAll(Of T As Control)(parent As Control) As List(Of T)
