@@ -368,7 +368,7 @@ Public Class Generator
 
 
     Private Sub TimerTick(sender As Object, e As EventArgs) Handles AutoSaveTimer.Tick
-
+        Call New Calls().AutoSave(Created_Tags)
     End Sub
 
     ''' <summary>
@@ -2037,7 +2037,7 @@ ResumeRemover:
 
         End Try
     End Sub
-    Private Sub Closing_butt(sender As Object, e As FormClosingEventArgs) Handles Me.Closing
+    Private Sub Closing_butt(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Only closes started by the user are prompted. Code paths that close the form set
         ' display_exit_message to False first.
         If display_exit_message = True Then

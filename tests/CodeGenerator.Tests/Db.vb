@@ -5,8 +5,18 @@ Imports Mono.Data.Sqlite
 ''' scripts, and reads back what a job wrote.
 ''' </summary>
 Public Module Db
-    Public ReadOnly Folder As String = IO.Path.GetDirectoryName(GetType(Db).Assembly.Location) & IO.Path.DirectorySeparatorChar
+    Public ReadOnly Folder As String = ProgramFolder()
     Public ReadOnly Primary As String = Folder & "Primary_Database.mdb"
+
+    ''' <summary>
+    ''' The test runner's application domain names the program's folder without the closing
+    ''' separator, which the program's BaseDirectory &amp; "file" paths need.
+    ''' </summary>
+    Private Function ProgramFolder() As String
+        Dim setup = CType(GetType(AppDomain).GetProperty("SetupInformationNoCopy", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(AppDomain.CurrentDomain), AppDomainSetup)
+        If Not setup.ApplicationBase.EndsWith(IO.Path.DirectorySeparatorChar) Then setup.ApplicationBase &= IO.Path.DirectorySeparatorChar
+        Return AppDomain.CurrentDomain.BaseDirectory
+    End Function
 
     Public Sub Fresh()
         CloseAll()

@@ -13,10 +13,6 @@ Public Module Ui
 
     Private Sub EnsureStarted()
         If _marshal IsNot Nothing Then Return
-        ' The test runner's application domain names its folder without the closing separator,
-        ' which the program's BaseDirectory & "file" paths need.
-        Dim setup = CType(GetType(AppDomain).GetProperty("SetupInformationNoCopy", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(AppDomain.CurrentDomain), AppDomainSetup)
-        If Not setup.ApplicationBase.EndsWith(IO.Path.DirectorySeparatorChar) Then setup.ApplicationBase &= IO.Path.DirectorySeparatorChar
         Dim ready As New ManualResetEvent(False)
         Dim t As New Thread(Sub()
                                 _marshal = New Control
@@ -107,6 +103,7 @@ Public Module Ui
     ''' </summary>
     Public Function Answer(Optional answer_ As String = "OK") As String
         Dim box As Form = WaitFor(Of Form)(AddressOf IsMessageBox)
+        Thread.Sleep(100)
         Dim text As String = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
         Press(box, answer_)
         Return text
@@ -156,6 +153,14 @@ Public Module Ui
     End Sub
 
     ''' <summary>
+    ''' Opens the menu that holds an item, then clicks the item.
+    ''' </summary>
+    Public Sub Click(item As ToolStripItem)
+        CType(item.OwnerItem, ToolStripDropDownItem).ShowDropDown()
+        item.PerformClick()
+    End Sub
+
+    ''' <summary>
     ''' Opens a fresh menu and presses one of its buttons.
     ''' </summary>
     Public Sub FromMenu(caption As String)
@@ -177,16 +182,31 @@ Public Module Ui
     End Function
 
     ''' <summary>
-    ''' Closes every open form without prompts, so each test starts from an empty screen.
+    ''' Closes every open form without prompts, releases a screen that waits on another, and resets
+    ''' the managers' shared state, so each test starts from an empty screen.
     ''' </summary>
     Public Sub CloseAll()
         For Each f In OpenForms()
+            Dim gen = TryCast(f, Generator)
+            If gen IsNot Nothing Then gen.display_exit_message = False
             Try
-                Dim gen = TryCast(f, Generator)
-                If gen IsNot Nothing Then gen.display_exit_message = False
-                OnForm(f, Sub() f.Dispose())
+                Dim closing = f.BeginInvoke(New Action(Sub() f.Dispose()))
+                If Not closing.AsyncWaitHandle.WaitOne(3000) Then
+                    GenManager.Re_enable()
+                    AttributeManager.Re_enable(True)
+                    closing.AsyncWaitHandle.WaitOne(3000)
+                End If
             Catch ex As Exception
             End Try
+        Next
+        For Each manager In {GetType(SplashManager), GetType(SelectionManager), GetType(ExportProg), GetType(ParentPickerManager), GetType(GenManager), GetType(AttributeManager), GetType(ExportManager)}
+            For Each field In manager.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+                If field.FieldType Is GetType(AutoResetEvent) Then
+                    field.SetValue(Nothing, New AutoResetEvent(False))
+                ElseIf Not field.FieldType.IsValueType Then
+                    field.SetValue(Nothing, Nothing)
+                End If
+            Next
         Next
     End Sub
 End Module
