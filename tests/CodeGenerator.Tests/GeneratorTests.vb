@@ -1,4 +1,6 @@
 Public Class GeneratorTests
+    Inherits ScreenTest
+
     Private Function OpenGenerator(purpose As String, Optional caption As String = "Generate Tags") As Generator
         FromMenu(caption)
         Dim gen = WaitFor(Of Generator)()

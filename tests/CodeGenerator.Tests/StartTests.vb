@@ -1,6 +1,8 @@
 Imports System.Threading
 
 Public Class StartTests
+    Inherits ScreenTest
+
     ''' <summary>
     ''' J1: the program's own start opens Main_Menu; a screen's Return opens a new menu and closes
     ''' itself, and the program ends with its last form.

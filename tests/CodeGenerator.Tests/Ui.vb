@@ -3,6 +3,17 @@ Imports System.Threading
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
+''' Each test closes what it left open, so no window outlives the run.
+''' </summary>
+Public MustInherit Class ScreenTest
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseAll()
+    End Sub
+End Class
+
+''' <summary>
 ''' Runs the program's forms on one UI thread with its own message loop, and answers the message
 ''' boxes, input boxes and file dialogs that a job raises, as a person would.
 ''' </summary>
@@ -34,13 +45,8 @@ Public Module Ui
     ''' </summary>
     Public Function Run(Of T)(f As Func(Of T)) As T
         EnsureStarted()
-        Return CType(_marshal.Invoke(f), T)
+        Return OnForm(_marshal, f)
     End Function
-
-    Public Sub Run(a As Action)
-        EnsureStarted()
-        _marshal.Invoke(a)
-    End Sub
 
     ''' <summary>
     ''' Starts an action on the UI thread that may stop on a dialog; Finish waits for its end.
@@ -87,11 +93,22 @@ Public Module Ui
     ''' Runs an action on the thread of the form.
     ''' </summary>
     Public Sub OnForm(f As Control, a As Action)
-        f.Invoke(a)
+        OnForm(f, Function()
+                      a()
+                      Return True
+                  End Function)
     End Sub
 
+    ''' <summary>
+    ''' A dialog that the action did not expect fails the test instead of waiting for a person.
+    ''' </summary>
     Public Function OnForm(Of T)(f As Control, a As Func(Of T)) As T
-        Return CType(f.Invoke(a), T)
+        Dim result = f.BeginInvoke(a)
+        If Not result.AsyncWaitHandle.WaitOne(Timeout) Then
+            Dim boxes = OpenForms().Where(AddressOf IsMessageBox).Select(Function(b) CStr(b.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(b)))
+            Throw New TimeoutException("UI call did not return; messages: " & String.Join(" | ", boxes) & "; open: " & OpenNames())
+        End If
+        Return CType(f.EndInvoke(result), T)
     End Function
 
     Private Function IsMessageBox(f As Form) As Boolean
@@ -190,7 +207,10 @@ Public Module Ui
             Dim gen = TryCast(f, Generator)
             If gen IsNot Nothing Then gen.display_exit_message = False
             Try
-                Dim closing = f.BeginInvoke(New Action(Sub() f.Dispose()))
+                Dim closing = f.BeginInvoke(New Action(Sub()
+                                                           f.Close()
+                                                           f.Dispose()
+                                                       End Sub))
                 If Not closing.AsyncWaitHandle.WaitOne(3000) Then
                     GenManager.Re_enable()
                     AttributeManager.Re_enable(True)

@@ -1,0 +1,165 @@
+Public Class AttributeTests
+    Inherits ScreenTest
+
+    ''' <summary>
+    ''' Chooses a save in the picker that a menu button opens.
+    ''' </summary>
+    Private Sub PickSave(caption As String, save As String)
+        FromMenu(caption)
+        Dim picker = WaitFor(Of Attribute_Load_Picker)()
+        OnForm(picker, Sub() Raise(FindAll(Of Label)(picker.GB1).First(Function(l) l.Text = save), "OnClick", EventArgs.Empty))
+    End Sub
+
+    Private Function OpenEditor(save As String) As AttributeGrabber
+        PickSave("Attributes", save)
+        Dim editor = WaitFor(Of AttributeGrabber)(Function(a) OnForm(a, Function() a.TreePlant.Nodes.Count > 0))
+        Return editor
+    End Function
+
+    Private Function Plant(editor As AttributeGrabber, text As String) As TreeNode
+        Return OnForm(editor, Function() editor.TreePlant.Nodes.Cast(Of TreeNode).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)).First(Function(n) n.Text = text))
+    End Function
+
+    Private Function Field(Of T As Control)(editor As AttributeGrabber, column As String) As T
+        Return OnForm(editor, Function() FindAll(Of T)(editor.Attributes).First(Function(c) CStr(c.Tag) = column))
+    End Function
+
+    ''' <summary>
+    ''' J10: the save's plants grouped by type, fields marked M or O with key filters, the AR
+    ''' look-up list and the date picker; edits are saved back into the save table.
+    ''' </summary>
+    <Fact>
+    Public Sub Edit_attributes_and_save()
+        Fresh()
+        Saves.Make("Site A")
+        Dim editor = OpenEditor("Site A")
+        Dim groups = OnForm(editor, Function() editor.TreePlant.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text & ":" & n.Nodes.Count).ToList())
+        Assert.Equal({"Pumps:2", "Valves:1"}, groups)
+        Dim pump = Plant(editor, "ST123-4567-PMP-1010")
+        OnForm(editor, Sub() editor.TreePlant.SelectedNode = pump)
+        Dim labels = OnForm(editor, Function() FindAll(Of Label)(editor.Attributes).Select(Function(l) l.Text).ToList())
+        Assert.Equal({"Parent Plant No*:", "Pump Type*:", "Install Date:", "Capacity*:", "Manufacturer:"}, labels)
+
+        Dim capacity = Field(Of TextBox)(editor, "Capacity")
+        OnForm(editor, Sub()
+                           Dim letter As New KeyPressEventArgs("a"c)
+                           Raise(capacity, "OnKeyPress", letter)
+                           Assert.True(letter.Handled)
+                           capacity.Text = "55"
+                           Raise(capacity, "OnLeave", EventArgs.Empty)
+                       End Sub)
+        Dim pumpType = Field(Of ComboBox)(editor, "AR5 Pump Type")
+        OnForm(editor, Sub()
+                           Assert.Equal({"Centrifugal", "Submersible", "Positive Displacement"}, CType(pumpType.DataSource, DataTable).AsEnumerable().Select(Function(r) r("DESC").ToString()))
+                           Assert.Equal("Submersible", pumpType.Text)
+                           pumpType.SelectedIndex = 2
+                           Raise(pumpType, "OnLeave", EventArgs.Empty)
+                       End Sub)
+        Dim installed = Field(Of TextBox)(editor, "Install Date")
+        Start(Sub() Raise(installed, "OnClick", EventArgs.Empty))
+        Finish()
+        OnForm(editor, Sub() FindAll(Of DateTimePicker)(editor.Attributes).Single().Value = New Date(2025, 7, 1))
+        Assert.Equal("01/07/2025", OnForm(editor, Function() installed.Text))
+
+        Start(Sub() editor.SaveToolStripMenuItem.PerformClick())
+        Assert.Equal("Data Saved under: Site A", Answer())
+        Finish()
+        Dim saved = Table("SELECT * FROM [Site A] WHERE Plant_No = 'ST123-4567-PMP-1010'").Rows(0)
+        Assert.Equal({"55", "Positive Displacement", "01/07/2025"}, {saved("Capacity"), saved("AR5 Pump Type"), saved("Install Date")})
+        Assert.Equal(4, Table("SELECT * FROM [Site A]").Rows.Count)
+    End Sub
+
+    ''' <summary>
+    ''' J10: "Pick Parent" opens Parent_Picker in Attribution mode and the chosen plant becomes the
+    ''' parent; Return asks to save and goes back to the menu.
+    ''' </summary>
+    <Fact>
+    Public Sub Pick_parent_and_return()
+        Fresh()
+        Saves.Make("Site A")
+        Dim editor = OpenEditor("Site A")
+        Dim valve = Plant(editor, "ST123-4567-VLV-1002")
+        OnForm(editor, Sub() editor.TreePlant.SelectedNode = valve)
+        Dim pick = Field(Of Button)(editor, "ParentPlant")
+        Start(Sub() pick.PerformClick())
+        Dim picker = WaitFor(Of Parent_Picker)(Function(p) p.sender_info = "Attribution")
+        OnForm(picker, Sub()
+                           Dim motor = picker.FDataTree.Nodes.Find("ST123-4567-MTR-1001", True).Single()
+                           picker.FDataTree.SelectedNode = motor
+                           If picker.Parent_.Text <> motor.Text Then picker.FDataTree.SelectedNode = motor
+                       End Sub)
+        Press(picker, "Select 'ST123-4567-MTR-1001' as Parent")
+        Finish()
+        Assert.Equal("ST123-4567-MTR-1001", OnForm(editor, Function() pick.Text))
+        Assert.Equal("ST123-4567-MTR-1001", editor.Attribute_holder.Select("Plant_No = 'ST123-4567-VLV-1002'")(0)("ParentPlant"))
+
+        Start(Sub() editor.Menu_Return.PerformClick())
+        Assert.Equal("Do you wish to save changes?", Answer("Yes"))
+        Answer()
+        Finish()
+        WaitFor(Of Main_Menu)()
+        Assert.Equal({"ST123-4567-MTR-1001"}, Column("SELECT ParentPlant FROM [Site A] WHERE Plant_No = 'ST123-4567-VLV-1002'"))
+    End Sub
+
+    ''' <summary>
+    ''' J11: the table view shows AR columns as look-up cells and greys the attributes a type does
+    ''' not use; its edits reach the editor, which saves them.
+    ''' </summary>
+    <Fact>
+    Public Sub Table_view()
+        Fresh()
+        Saves.Make("Site A")
+        Dim editor = OpenEditor("Site A")
+        OnForm(editor, Sub() editor.DataView_.PerformClick())
+        Dim view = WaitFor(Of DataGridPopUp)()
+        OnForm(view, Sub()
+                         Dim grid = view.DataGridView1
+                         Assert.IsType(Of DataGridViewComboBoxCell)(grid.Rows(0).Cells("AR5 Pump Type"))
+                         Assert.Equal("Submersible", grid.Rows(0).Cells("AR5 Pump Type").Value)
+                         grid.Refresh()
+                         Application.DoEvents()
+                         Assert.Equal(Color.Gray, grid.Rows(1).Cells("Capacity").Style.BackColor)
+                         Assert.NotEqual(Color.Gray, grid.Rows(0).Cells("Capacity").Style.BackColor)
+                         grid.Rows(1).Cells("Manufacturer").Value = "Valveco"
+                     End Sub)
+        Press(view, "Return")
+        Assert.Equal("Valveco", editor.Attribute_holder.Rows(1)("Manufacturer"))
+        Start(Sub() editor.SaveToolStripMenuItem.PerformClick())
+        Answer()
+        Finish()
+        Assert.Equal({"Valveco"}, Column("SELECT Manufacturer FROM [Site A] WHERE Plant_No = 'ST123-4567-VLV-1002'"))
+    End Sub
+
+    ''' <summary>
+    ''' The generator's "Attributes" saves first, opens the editor on that save and returns to the
+    ''' generator.
+    ''' </summary>
+    <Fact>
+    Public Sub Attributes_from_the_generator()
+        Fresh()
+        FromMenu("Generate Tags")
+        Dim gen = WaitFor(Of Generator)()
+        OnForm(gen, Sub()
+                        gen.Pur_CB.SelectedItem = "In Service"
+                        Choose(gen.Site_CB, "ST123")
+                        Choose(gen.Pro_CB, "4567")
+                        Choose(gen.Equip_CB, "TNK")
+                        gen.TrainNum.Value = 1
+                        gen.Num_Button.PerformClick()
+                        gen.Submit_Butt.PerformClick()
+                    End Sub)
+        Start(Sub() gen.Attributes_Butt.PerformClick())
+        Answer("Yes")
+        Type("Tanks")
+        Answer()
+        Finish()
+        Dim editor = WaitFor(Of AttributeGrabber)(Function(a) OnForm(a, Function() a.TreePlant.Nodes.Count > 0))
+        Assert.Equal("ST123-4567-TNK-1001", OnForm(editor, Function() editor.TreePlant.Nodes(0).Nodes(0).Text))
+        Assert.False(gen.Visible)
+        Start(Sub() editor.Menu_Return.PerformClick())
+        Answer()
+        Finish()
+        WaitFor(Of Generator)(Function(g) g Is gen)
+        Assert.Equal("Save Name: 'Tanks'", OnForm(gen, Function() gen.STableName.Text))
+    End Sub
+End Class
