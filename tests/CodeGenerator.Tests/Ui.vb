@@ -103,6 +103,7 @@ Public Module Ui
     ''' A dialog that the action did not expect fails the test instead of waiting for a person.
     ''' </summary>
     Public Function OnForm(Of T)(f As Control, a As Func(Of T)) As T
+        If Not f.InvokeRequired Then Return a()
         Dim result = f.BeginInvoke(a)
         If Not result.AsyncWaitHandle.WaitOne(Timeout) Then
             Dim boxes = OpenForms().Where(AddressOf IsMessageBox).Select(Function(b) CStr(b.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(b)))
