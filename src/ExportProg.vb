@@ -67,6 +67,8 @@ Public NotInheritable Class ExportProg
     ''' </summary>
     Private Shared Sub DoShowSplash()
         _Splash = New ExportProgress()
+        ' The window handle is made here, so callers' Invoke calls find it before ShowDialog.
+        Dim handle As IntPtr = _Splash.Handle
         _Wait.Set()
         _Splash.ShowDialog()
     End Sub

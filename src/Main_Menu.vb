@@ -15,14 +15,18 @@ Public Class Main_Menu
     End Sub
 
     Private Sub Attribute_Butt_Click(sender As Object, e As EventArgs) Handles Attribute_Butt.Click
-        Attribute_Load_Picker.Sender_ = "Attribute"
-        Dim ALP As New Attribute_Load_Picker
-        ALP.Show()
-        Me.Close()
+        OpenSaves("Attribute")
     End Sub
 
     Private Sub Export_Butt_Click(sender As Object, e As EventArgs) Handles Export_Butt.Click
-        Attribute_Load_Picker.Sender_ = "Export"
+        OpenSaves("Export")
+    End Sub
+
+    ''' <summary>
+    ''' Lists the saves; the mode decides what a chosen save opens.
+    ''' </summary>
+    Private Sub OpenSaves(mode As String)
+        Attribute_Load_Picker.Sender_ = mode
         Dim ALP As New Attribute_Load_Picker
         ALP.Show()
         Me.Close()

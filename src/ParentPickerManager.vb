@@ -40,9 +40,10 @@ Public NotInheritable Class ParentPickerManager
         ' process alive while the window is open.
         newWindowThread.IsBackground = False
 
-        ' Show_ does not wait for DoShow. Calls that use _PPicker must not be made until the form
-        ' has been created.
+        ' Show_ returns once DoShow has created the form and its handle, so _PPicker can be used.
+        _Wait = New Threading.ManualResetEvent(False)
         newWindowThread.Start()
+        _Wait.WaitOne()
 
     End Sub
 
@@ -83,6 +84,8 @@ Public NotInheritable Class ParentPickerManager
     Private Shared Sub DoShow()
 
         _PPicker = New Parent_Picker
+        Dim handle As IntPtr = _PPicker.Handle
+        _Wait.Set()
         ' Runs the picker's message loop on this thread, so every call to the form must go through
         ' Invoke.
         Application.Run(_PPicker)

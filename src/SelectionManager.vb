@@ -68,6 +68,8 @@ Public NotInheritable Class SelectionManager
     Private Shared Sub DoShow()
         _Selection = New Search_Selection()
 
+        ' The window handle is made here, so callers' Invoke calls find it before ShowDialog.
+        Dim handle As IntPtr = _Selection.Handle
         _Wait.Set()
         ' ShowDialog runs a message loop on the task's thread until the window closes.
         _Selection.ShowDialog()

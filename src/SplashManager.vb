@@ -41,6 +41,8 @@ Public NotInheritable Class SplashManager
 
     Private Shared Sub DoShowSplash()
         _Splash = New SplashScreen
+        ' The window handle is made here, so callers' Invoke calls find it before ShowDialog.
+        Dim handle As IntPtr = _Splash.Handle
         _Wait.Set()
         _Splash.ShowDialog()
     End Sub

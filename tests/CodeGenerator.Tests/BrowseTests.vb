@@ -69,7 +69,7 @@ Public Class BrowseTests
                                         Return m
                                     End Function)
         Start(Sub() menu.TagBrowser_Butt.PerformClick())
-        Dim browser = WaitFor(Of TagForm)()
+        Dim browser = WaitFor(Of TagForm)(Function(t) t.Initialised)
         OnForm(browser, Sub() PickSite(browser.cmbSites, "Eastbrook"))
         Assert.Equal({"RES0042 || Eastbrook Reservoir", "RES0042-TNK-1001 || Tank"}, OnForm(browser, Function() Texts(browser.treAssets.Nodes)))
         OnForm(browser, Sub()
