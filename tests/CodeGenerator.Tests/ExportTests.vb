@@ -87,13 +87,12 @@ Public Class ExportTests
         OnForm(window, Sub() window.Return_butt.PerformClick())
         Press(WaitFor(Of Main_Menu)(), "Options")
         Dim options = WaitFor(Of Options_Window)()
-        For Each name In {"Site A", "", "Imported"}
+        For Each attempt In {("Site A", "Invalid Save; Save name already exists"), ("", "Enter Valid Name"), ("Imported", "Save has been imported as: Imported")}
             Start(Sub() options.Import_but.PerformClick())
             ChooseFile(path)
-            Type(name)
-            Dim message = Answer()
+            Type(attempt.Item1)
+            Assert.Equal(attempt.Item2, Answer())
             Finish()
-            Assert.Equal(If(name = "Site A", "Invalid Save; Save name already exists", If(name = "", "Enter Valid Name", "Save has been imported as: Imported")), message)
         Next
         Assert.Equal(Saves.Rows.Select(Function(r) r(4)), Column("SELECT Purpose FROM Imported"))
     End Sub

@@ -169,17 +169,15 @@ Public Class GeneratorTests
         Assert.Equal("ST123-4567-PMP-1002", OnForm(gen, Function() gen.Search_Textbox.Text))
         Search(gen, "ST123-5100-TNK")
         Assert.Equal("ST123-5100-TNK-1001", OnForm(gen, Function() gen.Search_Textbox.Text))
-        For Each entry In {"ST123", "ST999-1234", "SP007XX"}
-            OnForm(gen, Sub() gen.Search_Textbox.Text = entry)
+        For Each entry In {("ST123", "Entry not valid"),
+                           ("ST999-1234", "Value not found, re-enter or try to shorten search. E.g.ST999-"),
+                           ("SP007XX", "Value not found, re-enter or try to shorten search. E.g.SP0"),
+                           ("RES0042", "Searched Equipment does not have a valid Parent")}
+            OnForm(gen, Sub() gen.Search_Textbox.Text = entry.Item1)
             Start(Sub() gen.Num_Button.PerformClick())
-            Dim message = Answer()
+            Assert.Equal(entry.Item2, Answer())
             Finish()
-            Assert.Equal(If(entry = "ST123", "Entry not valid", If(entry = "SP007XX", "Value not found, re-enter or try to shorten search. E.g.SP0", "Value not found, re-enter or try to shorten search. E.g.ST999-")), message)
         Next
-        OnForm(gen, Sub() gen.Search_Textbox.Text = "RES0042")
-        Start(Sub() gen.Num_Button.PerformClick())
-        Assert.Equal("Searched Equipment does not have a valid Parent", Answer())
-        Finish()
     End Sub
 
     ''' <summary>
