@@ -108,6 +108,7 @@ Public NotInheritable Class GenManager 'module for generator form, to handle for
         Gen.Equip_No = existing(0)("Equip_No").ToString
         Gen.Desc1 = existing(0)("Equip_Desc1").ToString
         Gen.Desc2 = existing(0)("Equip_Desc2").ToString
+        Gen.existing_par = existing(0)("Parent_Plant_No").ToString
         Gen.Verified_.Checked = True
         Gen.Verified_lbl.Visible = True
         Gen.Tictoc.Interval = 100

@@ -442,6 +442,8 @@ Public Class Generator
             sul = Site_CB.SelectedValue
             Pro_1 = Pro_CB.SelectedValue
             Combo = Equip_CB.SelectedValue
+            ' A missing selection leaves its value Nothing, and the general catch reports it.
+            If sul Is Nothing Or Pro_1 Is Nothing Or Combo Is Nothing Then Throw New ArgumentNullException
 
             ' PRO tags are site plus process, with no sequence number.
             If Combo = "PRO" Then
@@ -449,8 +451,7 @@ Public Class Generator
                 E9TagLbl.Text = combined
                 E9TagLbl.Tag = E9TagLbl.Text
             Else
-                ' A site code longer than five characters leaves the process out of the tag. A
-                ' missing selection makes sul Nothing, and the general catch reports it.
+                ' A site code longer than five characters leaves the process out of the tag.
                 If sul.Length > 5 Then
                     Dim combined As String = sul & "-" & Combo
                     E9TagLbl.Text = combined
@@ -1593,17 +1594,17 @@ ResumeRemover:
             Delete_table.Rows.Remove(search(0))
 
             'tree
-            Tree.Nodes.Remove(Tag_node)
+            Tag_node.Remove()
         ElseIf purpose <> "In Service" And purpose <> "Proposed" Then
             Created_Tags.Rows.Remove(Remove_row)
             'tree
-            Tree.Nodes.Remove(Tag_node)
+            Tag_node.Remove()
         Else
             'remove from CT cat
             Created_Tags.Rows.Remove(Remove_row)
 
             'tree
-            Tree.Nodes.Remove(Tag_node)
+            Tag_node.Remove()
             search = dt_Equip_Current.Select("Plant_No= '" & Tag_Int & "'")
             dt_Equip_Current.Rows.Remove(search(0))
 
@@ -1836,6 +1837,8 @@ ResumeRemover:
             If Not startup Then
                 Dim Cons_data As DataTable = Nothing
                 Dim CB As ComboBox = DirectCast(sender, ComboBox)
+                ' A pick from the list, not typing: filtering now would shrink the list under it.
+                If CB.SelectedIndex <> -1 AndAlso CB.Text = CB.GetItemText(CB.SelectedItem) Then Exit Sub
                 ' Unhooked while the data source and text are reset, since both raise TextChanged
                 ' and would re-enter this handler.
                 RemoveHandler CB.TextChanged, AddressOf CB_typing
@@ -2132,9 +2135,10 @@ ResumeRemover:
 
         If e.Node.Parent.Text = "Dispose" Then Exit Sub
 
-        ' Requires the node text to be a plant number in Created_Tags, which holds while the tree
-        ' shows tags rather than descriptions.
+        ' While the tree shows descriptions the node text is no plant number: nothing is found and
+        ' the parent label stays as it is.
         r = Created_Tags.Select("Plant_No ='" & e.Node.Text & "'")
+        If r.Length = 0 Then Exit Sub
 
         Parent = r(0)("ParentPlant").ToString
 

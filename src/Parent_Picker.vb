@@ -87,7 +87,6 @@ Public Class Parent_Picker
 		Me.AutoSize = False
 		' Set the resize anchoring on the current Frame selector
 		Me.AutoScaleMode = Windows.Forms.AutoScaleMode.Dpi
-		Me.AutoSize = True
 		Me.Size = MinimumSize
 		Me.BringToFront()
         ' The next AfterSelect only clears the selection and resets this flag.

@@ -19,6 +19,17 @@ Public Class GeneratorTests
                            End Function)
     End Function
 
+    ''' <summary>
+    ''' Types into a filtered combo box and clicks a later entry of the dropped list, then leaves.
+    ''' </summary>
+    Private Sub Pick(box As ComboBox, typed As String, entry As String)
+        box.Text = typed
+        Dim index = Enumerable.Range(0, box.Items.Count).First(Function(i) box.GetItemText(box.Items(i)) = entry)
+        Assert.NotEqual(0, index)
+        box.SelectedIndex = index
+        Raise(box, "OnLeave", EventArgs.Empty)
+    End Sub
+
     Private Sub Record(gen As Generator, Optional quantity As Integer = 1)
         OnForm(gen, Sub()
                         gen.Quantity.Value = quantity
@@ -56,13 +67,26 @@ Public Class GeneratorTests
     End Sub
 
     ''' <summary>
-    ''' J2: the next free number after the highest existing one, recorded three times.
+    ''' J2: entries picked from the filtered lists, the next free number after the highest
+    ''' existing one, recorded three times, on a form that shows its controls.
     ''' </summary>
     <Fact>
     Public Sub Generate_and_record_tags()
         Fresh()
         Dim gen = OpenGenerator("In Service")
-        Assert.Equal("ST123-4567-PMP-1010", Generate(gen, "ST123", "4567", "PMP"))
+        Assert.Equal("ST123-4567-PMP-1010", OnForm(gen, Function()
+                                                            Pick(gen.Site_CB, "s", "ST123-Northfield Treatment")
+                                                            Choose(gen.Pro_CB, "4567")
+                                                            Pick(gen.Equip_CB, "m", "PMP - Pump")
+                                                            gen.TrainNum.Value = 1
+                                                            gen.Num_Button.PerformClick()
+                                                            Return gen.E9TagLbl.Text
+                                                        End Function))
+        OnForm(gen, Sub()
+                        For Each c As Control In {gen.Site_CB, gen.Pro_CB, gen.Equip_CB, gen.Num_Button, gen.Submit_Butt, gen.Created_tree, gen.Menu_Return}
+                            Assert.True(c.Width > 0 AndAlso gen.ClientRectangle.Contains(c.Bounds), c.Name & " " & c.Bounds.ToString())
+                        Next
+                    End Sub)
         Record(gen, 3)
         Assert.Equal({"ST123-4567-PMP-1010", "ST123-4567-PMP-1011", "ST123-4567-PMP-1012"}, Tags(gen))
         Dim first = gen.Created_Tags.Rows(0)
@@ -73,12 +97,21 @@ Public Class GeneratorTests
 
     ''' <summary>
     ''' The sequence rule: one, two and three digits after the highest number, "Max value reached",
-    ''' a fresh train starting at 001, PRO tags and site codes over five characters.
+    ''' a fresh train starting at 001, PRO tags and site codes over five characters; no tag
+    ''' without an equipment type.
     ''' </summary>
     <Fact>
     Public Sub Sequence_numbers_and_tag_forms()
         Fresh()
         Dim gen = OpenGenerator("Proposed")
+        Start(Sub()
+                  Choose(gen.Site_CB, "SP007")
+                  Choose(gen.Pro_CB, "6200")
+                  gen.Num_Button.PerformClick()
+              End Sub)
+        Assert.Equal("Invalid fields, check all fields are filled out", Answer())
+        Finish()
+        Assert.False(OnForm(gen, Function() gen.E9TagLbl.Visible))
         Assert.Equal("SP007-6200-PMP-1002", Generate(gen, "SP007", "6200", "PMP"))
         Assert.Equal("SP007-6200-PMP-2001", Generate(gen, "SP007", "6200", "PMP", 2))
         Dim withHighest = Function(highest As String) OnForm(gen, Function()
@@ -140,13 +173,13 @@ Public Class GeneratorTests
 
     ''' <summary>
     ''' J3: a search with several matches opens Search_Selection and the choice fills the search
-    ''' box; the tag is recorded as Modify after confirmation.
+    ''' box; the tag is recorded as Modify with the chosen match's parent after confirmation.
     ''' </summary>
     <Fact>
     Public Sub Modify_an_existing_tag()
         Fresh()
         Dim gen = OpenGenerator("Modify", "Modify Tags")
-        Search(gen, "ST123-4567-PMP-100", "ST123-4567-PMP-1002")
+        Search(gen, "ST123-4567", "ST123-4567-PMP-1002")
         Assert.Equal("ST123-4567-PMP-1002", OnForm(gen, Function() gen.Search_Textbox.Text))
         Assert.True(OnForm(gen, Function() gen.Verified_.Checked))
         Start(Sub() gen.Submit_Butt.PerformClick())
@@ -232,6 +265,7 @@ Public Class GeneratorTests
         OnForm(gen, Sub() gen.remove_button.PerformClick())
         Assert.Equal("Remove Tag", OnForm(gen, Function() gen.remove_button.Text))
         Assert.Equal({"ST123-4567-PMP-1010"}, Tags(gen))
+        Assert.Equal({"ST123-4567-PMP-1010"}, TreeTexts(gen))
         Assert.Equal("ST123-4567-PMP-1011", Generate(gen, "ST123", "4567", "PMP"))
 
         OnForm(gen, Sub() gen.Pur_CB.SelectedItem = "Modify")
@@ -246,11 +280,13 @@ Public Class GeneratorTests
         Answer("No")
         Finish()
         Assert.Equal({"ST123-4567-PMP-1010"}, Tags(gen))
+        Assert.Equal({"In Service"}, OnForm(gen, Function() gen.Created_tree.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToList()))
         Assert.Single(gen.dt_Equip_Current.Select("Plant_No = 'ST123-5100-TNK-1001'"))
     End Sub
 
     ''' <summary>
-    ''' J5: the switch shows descriptions in place of tags, and back.
+    ''' J5: the switch shows descriptions in place of tags, and back; a click on a description
+    ''' leaves the parent label as it was.
     ''' </summary>
     <Fact>
     Public Sub Tag_description_switch()
@@ -261,6 +297,10 @@ Public Class GeneratorTests
         OnForm(gen, Sub() gen.Tree_TagSwitch.PerformClick())
         Assert.Equal({"Valve, Water Treatment"}, TreeTexts(gen))
         Assert.Equal("Desc -> Tag", OnForm(gen, Function() gen.Tree_TagSwitch.Text))
+        Dim label = OnForm(gen, Function() gen.Parent_lbl.Text)
+        Dim described = Node(gen, "Valve, Water Treatment")
+        OnForm(gen, Sub() gen.Created_tree.SelectedNode = described)
+        Assert.Equal(label, OnForm(gen, Function() gen.Parent_lbl.Text))
         OnForm(gen, Sub() gen.Tree_TagSwitch.PerformClick())
         Assert.Equal({"ST123-4567-VLV-1002"}, TreeTexts(gen))
     End Sub
@@ -289,6 +329,11 @@ Public Class GeneratorTests
                            If picker.Parent_.Text <> "ST123-4567-PMP-1002" Then picker.FDataTree.SelectedNode = pump
                        End Sub)
         Assert.Equal("Select 'ST123-4567-PMP-1002' as Parent", OnForm(picker, Function() picker.Select_butt.Text))
+        OnForm(picker, Sub()
+                           Dim select_ = picker.Select_butt.Bounds
+                           Assert.True(picker.ClientRectangle.Contains(select_) AndAlso Not select_.IntersectsWith(picker.Return_butt.Bounds), select_.ToString())
+                           Assert.True(picker.FDataTree.Bottom <= select_.Top)
+                       End Sub)
         Press(picker, "Select 'ST123-4567-PMP-1002' as Parent")
         Finish()
         Assert.Equal({"ST123-4567-PMP-1002"}, Tags(gen, "ParentPlant"))
