@@ -667,7 +667,7 @@ Public Class AttributeGrabber
                     ' -1 clears that, so the stored text is shown instead of the first entry.
                     TMP_CMB.SelectedIndex = -1
                     If text_ = Nothing Then
-                        TMP_CMB.Text = ""
+                        TMP_CMB.Text = Nothing
                     Else
                         TMP_CMB.Text = text_
                     End If
@@ -740,9 +740,9 @@ Public Class AttributeGrabber
         ' Date_selected strips the "_" again to find the text box that opened the picker.
         Datetime_box.Tag = Caller.Tag + "_"
         Datetime_box.Name = "Dater"
-        ' The picker sits tiny over the text box, so only its calendar drop-down is seen.
-        Datetime_box.Width = 5
-        Datetime_box.Height = 5
+        ' The picker covers the text box, so its date is picked or typed in place.
+        Datetime_box.Width = Caller.Width
+        Datetime_box.Height = Caller.Height
         Datetime_box.Format = DateTimePickerFormat.Custom
         Datetime_box.Visible = True
         Datetime_box.CustomFormat = "dd/MM/yyyy"
@@ -752,6 +752,7 @@ Public Class AttributeGrabber
         ' control named Dater.
         AddHandler Tmp_dat_caller.Validated, Sub() Dispose_date()
         Attributes.Controls.Add(Tmp_dat_caller)
+        Tmp_dat_caller.BringToFront()
         Tmp_dat_caller.Select()
         ' Alt+Down opens the calendar. It reaches the picker because the picker has just been
         ' selected.

@@ -7,6 +7,7 @@ Public Class DataGridPopUp
     Public ds As New DataSet 'Master list of table structures and data
     Public displaystyle As DataGridViewComboBoxDisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
     Private Sub DataGridPopUp_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Me.AutoSize = False
         Me.BackColor = Color.FromArgb(93, 151, 50)
 
         Dim DestCol As DataColumn
@@ -87,8 +88,7 @@ Public Class DataGridPopUp
         End With
 
         Me.CenterToScreen()
-        ' The size reached while auto-sizing becomes the floor, so the user can enlarge but not
-        ' shrink the form.
+        ' The laid-out size becomes the floor, so the user can enlarge but not shrink the form.
         Me.MinimumSize = Me.Size
         Me.AutoSize = False
         Me.Size = Me.MinimumSize
@@ -181,7 +181,7 @@ Public Class DataGridPopUp
         ' The grid row index is used as the DataTable row index, so this holds only while both
         ' share the same order.
         Dim row As Integer = DataGridView1.CurrentCell.RowIndex
-        Dim code As String = Attribute_holder.Rows(row)(2).ToString
+        Dim code As String = Attribute_holder.Rows(row)("Plant_No").ToString
         ' The site is the plant code text before its first dash and narrows the database query.
         Dim site As String = Strings.Left(code, code.IndexOf("-"))
         Dim parent_table As New DataTable
@@ -228,11 +228,12 @@ Public Class DataGridPopUp
         Catch ex As Exception
             MsgBox("Parent not found")
             DataGridView1.CurrentCell.Value = Nothing
+            ' Mono leaves the cell before it takes the typed text, which would then come back.
+            parents_check.Text = Nothing
         End Try
 Gotoit:
         ' The Leave handler is added on each edit, so it is removed here to run once.
         RemoveHandler parents_check.Leave, AddressOf Leave_parent
-        DataGridView1.CurrentCell = Nothing
         DataGridView1.AutoResizeColumns()
     End Sub
 

@@ -26,12 +26,14 @@ Public Class AttributeTests
 
     ''' <summary>
     ''' J10: the save's plants grouped by type, fields marked M or O with key filters, the AR
-    ''' look-up list and the date picker; edits are saved back into the save table.
+    ''' look-up list and the date typed into the picker over its field; edits are saved back into
+    ''' the save table.
     ''' </summary>
     <Fact>
     Public Sub Edit_attributes_and_save()
         Fresh()
         Saves.Make("Site A")
+        Table("UPDATE [Site A] SET [AR5 Pump Type] = '' WHERE Plant_No = 'ST123-4567-PMP-1002'")
         Dim editor = OpenEditor("Site A")
         Dim groups = OnForm(editor, Function() editor.TreePlant.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text & ":" & n.Nodes.Count).ToList())
         Assert.Equal({"Pumps:2", "Valves:1"}, groups)
@@ -58,14 +60,30 @@ Public Class AttributeTests
         Dim installed = Field(Of TextBox)(editor, "Install Date")
         Start(Sub() Raise(installed, "OnClick", EventArgs.Empty))
         Finish()
-        OnForm(editor, Sub() FindAll(Of DateTimePicker)(editor.Attributes).Single().Value = New Date(2025, 7, 1))
-        Assert.Equal("01/07/2025", OnForm(editor, Function() installed.Text))
+        OnForm(editor, Sub()
+                           Dim picker = FindAll(Of DateTimePicker)(editor.Attributes).Single()
+                           Assert.Equal({installed.Left, installed.Width, 0}, {picker.Left, picker.Width, editor.Attributes.Controls.GetChildIndex(picker)})
+                           For Each key In ">05>03>2024"
+                               If key = ">"c Then Raise(picker, "OnKeyDown", New KeyEventArgs(Keys.Right)) Else Raise(picker, "OnKeyPress", New KeyPressEventArgs(key))
+                           Next
+                       End Sub)
+        Assert.Equal("05/03/2024", OnForm(editor, Function() installed.Text))
+
+        Dim other = Plant(editor, "ST123-4567-PMP-1002")
+        OnForm(editor, Sub() editor.TreePlant.SelectedNode = other)
+        Dim otherType = Field(Of ComboBox)(editor, "AR5 Pump Type")
+        OnForm(editor, Sub()
+                           Assert.Equal("", otherType.Text)
+                           otherType.SelectedIndex = 0
+                           Raise(otherType, "OnLeave", EventArgs.Empty)
+                       End Sub)
 
         Start(Sub() editor.SaveToolStripMenuItem.PerformClick())
         Assert.Equal("Data Saved under: Site A", Answer())
         Finish()
         Dim saved = Table("SELECT * FROM [Site A] WHERE Plant_No = 'ST123-4567-PMP-1010'").Rows(0)
-        Assert.Equal({"55", "Positive Displacement", "01/07/2025"}, {saved("Capacity"), saved("AR5 Pump Type"), saved("Install Date")})
+        Assert.Equal({"55", "Positive Displacement", "05/03/2024"}, {saved("Capacity"), saved("AR5 Pump Type"), saved("Install Date")})
+        Assert.Equal({"Centrifugal"}, Column("SELECT [AR5 Pump Type] FROM [Site A] WHERE Plant_No = 'ST123-4567-PMP-1002'"))
         Assert.Equal(4, Table("SELECT * FROM [Site A]").Rows.Count)
     End Sub
 
@@ -102,8 +120,9 @@ Public Class AttributeTests
     End Sub
 
     ''' <summary>
-    ''' J11: the table view shows AR columns as look-up cells and greys the attributes a type does
-    ''' not use; its edits reach the editor, which saves them.
+    ''' J11: the table view shows AR columns as look-up cells across the window and greys the
+    ''' attributes a type does not use; a parent that neither the save nor the database holds is
+    ''' refused; its edits reach the editor, which saves them.
     ''' </summary>
     <Fact>
     Public Sub Table_view()
@@ -112,8 +131,8 @@ Public Class AttributeTests
         Dim editor = OpenEditor("Site A")
         OnForm(editor, Sub() editor.DataView_.PerformClick())
         Dim view = WaitFor(Of DataGridPopUp)()
+        Dim grid = view.DataGridView1
         OnForm(view, Sub()
-                         Dim grid = view.DataGridView1
                          Assert.IsType(Of DataGridViewComboBoxCell)(grid.Rows(0).Cells("AR5 Pump Type"))
                          Assert.Equal("Submersible", grid.Rows(0).Cells("AR5 Pump Type").Value)
                          grid.Refresh()
@@ -121,13 +140,32 @@ Public Class AttributeTests
                          Assert.Equal(Color.Gray, grid.Rows(1).Cells("Capacity").Style.BackColor)
                          Assert.NotEqual(Color.Gray, grid.Rows(0).Cells("Capacity").Style.BackColor)
                          grid.Rows(1).Cells("Manufacturer").Value = "Valveco"
+                         Assert.True(grid.Width > 2 * view.Ret_Butt.Width, grid.Width & " " & view.Ret_Butt.Width)
                      End Sub)
+        Dim typeParent = Function(typed As String) OnForm(view, Function()
+                                                                    grid.CurrentCell = grid.Rows(1).Cells("ParentPlant")
+                                                                    grid.BeginEdit(True)
+                                                                    grid.EditingControl.Text = typed
+                                                                    Return grid.EditingControl
+                                                                End Function)
+        ' A click on another cell leaves the edit before the grid takes its text.
+        Dim editing = typeParent("ST123-9999")
+        Start(Sub() Raise(editing, "OnLeave", EventArgs.Empty))
+        Assert.Equal("Parent not found", Answer())
+        Finish()
+        Assert.Equal("", OnForm(view, Function()
+                                          grid.EndEdit()
+                                          Return Convert.ToString(grid.Rows(1).Cells("ParentPlant").Value)
+                                      End Function))
+        ' Keys that move to another cell end the edit first.
+        typeParent("ST123-4567-PMP-1010")
+        OnForm(view, Sub() grid.CurrentCell = grid.Rows(1).Cells("Location"))
         Press(view, "Return")
         Assert.Equal("Valveco", editor.Attribute_holder.Rows(1)("Manufacturer"))
         Start(Sub() editor.SaveToolStripMenuItem.PerformClick())
         Answer()
         Finish()
-        Assert.Equal({"Valveco"}, Column("SELECT Manufacturer FROM [Site A] WHERE Plant_No = 'ST123-4567-VLV-1002'"))
+        Assert.Equal({"Valveco|ST123-4567-PMP-1010"}, Column("SELECT Manufacturer || '|' || ParentPlant FROM [Site A] WHERE Plant_No = 'ST123-4567-VLV-1002'"))
     End Sub
 
     ''' <summary>
