@@ -333,10 +333,10 @@ Public Class Export_Window
                         Else
                             Dim date_format As String = Nothing
                             Try
-                                ' Convert.ToDateTime reads the text with the machine's current
-                                ' culture, so whether input is day-first or month-first depends on
-                                ' regional settings. Unparseable text is left unchanged.
-                                Dim dove As Date = Convert.ToDateTime(export_table(line)(search_column).ToString)
+                                ' The attribute editor writes dates day-first (dd/MM/yyyy), read
+                                ' here whatever the machine's culture. Unparseable text is left
+                                ' unchanged.
+                                Dim dove As Date = Date.ParseExact(export_table(line)(search_column).ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
                                 Dim Tidy_Date As String = Format(dove, "dd/MM/yyyy")
                                 date_format = Date.ParseExact(Tidy_Date, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
                                 export_table(line)(search_column) = date_format
@@ -602,6 +602,7 @@ Public Class Export_Window
         Dim strOut As String = Nothing
         Dim saveDialog As New SaveFileDialog
         saveDialog.Filter = "Excel File (*.xls*)|*.xls"
+        saveDialog.InitialDirectory = AppDomain.CurrentDomain.BaseDirectory
         If saveDialog.ShowDialog() = DialogResult.OK Then
             strOut = saveDialog.FileName
         Else

@@ -97,6 +97,7 @@ Public Class Options_Window
         Dim fileString As String
 
         Dim dbopenfile As New OpenFileDialog()
+        dbopenfile.InitialDirectory = AppDomain.CurrentDomain.BaseDirectory
         If dbopenfile.ShowDialog = DialogResult.OK Then
             fileString = dbopenfile.FileName
         Else
@@ -313,7 +314,8 @@ Public Class Options_Window
         Dim dbAddedSaveAlready As Boolean = False
 
         Dim dbopenfile As New OpenFileDialog With {
-            .Filter = "Excel Workbook|*.xls|Excel Workbook|*.xlsx"
+            .Filter = "Excel Workbook|*.xls|Excel Workbook|*.xlsx",
+            .InitialDirectory = AppDomain.CurrentDomain.BaseDirectory
         }
 
         Dim fileString As String
@@ -399,7 +401,7 @@ Public Class Options_Window
                 Dim dbsavedoc = New DataTable
 
                 'the initial query string selects all from one save
-                Dim saveQueryString As String = "SELECT * FROM " & dbTableName
+                Dim saveQueryString As String = "SELECT * FROM " & Bracket_Name(dbTableName)
 
                 'pulls the current chosen save from the database list and places
                 'into datatable dbsavedoc
@@ -555,7 +557,8 @@ Public Class Options_Window
         Dim dt2 As New DataTable
 
         Dim dbopenfile As New OpenFileDialog With {
-            .Filter = "Excel Workbook|*.xls|Excel Workbook|*.xlsx"
+            .Filter = "Excel Workbook|*.xls|Excel Workbook|*.xlsx",
+            .InitialDirectory = AppDomain.CurrentDomain.BaseDirectory
         }
 
         If dbopenfile.ShowDialog = DialogResult.OK Then

@@ -50,7 +50,7 @@ Public Module Saves
         New String() {"1", "ST123-4567-PMP-1010", "Pump", "Water Treatment", "In Service", "", "PUMP", "CENTRIFUGAL", "PUMP-CENT", "PMP-01", "ST123-4567", "LOC01", "S2345", "Submersible", "05/03/2024", "40", "Acme"},
         New String() {"2", "ST123-4567-VLV-1002", "Valve", "Water Treatment", "Proposed", "", "VALVE", "GATE", "VALVE-GATE", "VLV-01", "ST123-4567-PMP-1010", "LOC01", "S2345", "", "dd/mm/yyyy", "", ""},
         New String() {"3", "ST123-5100-TNK-1001", "Tank", "Sludge", "Dispose", "00001000009", "", "", "", "", "", "", "", "", "", "", ""},
-        New String() {"4", "ST123-4567-PMP-1002", "Pump", "Treated Water", "Replace", "00001000004", "PUMP", "CENTRIFUGAL", "PUMP-CENT", "PMP-01", "ST123-4567", "LOC01", "S2345", "Centrifugal", "", "", ""}}
+        New String() {"4", "ST123-4567-PMP-1002", "Pump", "Treated Water", "Replace", "00001000004", "PUMP", "CENTRIFUGAL", "PUMP-CENT", "PMP-01", "ST123-4567", "LOC01", "S2345", "Centrifugal", "16/12/2026", "", ""}}
 
     Public Sub Make(name As String)
         Run(Function() New Options_Window().Find_Saves())

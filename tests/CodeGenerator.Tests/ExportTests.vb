@@ -58,8 +58,8 @@ Public Class ExportTests
         Dim lines = rows.Skip(1).Select(Function(r) String.Join("|", fields.Select(Function(n) cell(r, n)))).ToList()
         Assert.Equal({"DI", "DI", "IS", "IS", "PO"}, rows.Skip(1).Select(Function(r) cell(r, "Equip_Status")))
         Dim today = Date.Today.ToString("yyyyMMdd")
-        Assert.Equal({"C|IS|ST123-4567-PMP-1002|00001000004|Y|A|ST123-4567|4100|OPS1|||CEN",
-                      "C|IS|ST123-4567-PMP-1010||Y|A|ST123-4567|4100|OPS1||" & Convert.ToDateTime("05/03/2024").ToString("yyyyMMdd") & "|SUB",
+        Assert.Equal({"C|IS|ST123-4567-PMP-1002|00001000004|Y|A|ST123-4567|4100|OPS1||20261216|CEN",
+                      "C|IS|ST123-4567-PMP-1010||Y|A|ST123-4567|4100|OPS1||20240305|SUB",
                       "C|PO|ST123-4567-VLV-1002||N|E|ST123-4567-PMP-1010|4100|OPS1|||",
                       "M|DI|ST123-4567-PMP-1002-X1|00001000004|N|E|DI|||" & today & "||",
                       "M|DI|ST123-5100-TNK-1001-X1|00001000009|N|E||||" & today & "||"}, lines.OrderBy(Function(l) l))

@@ -64,14 +64,14 @@ Public Class OptionsTests
     End Sub
 
     ''' <summary>
-    ''' J16: the save whose tags all stand in ApprovedTags is approved: kept tags join
-    ''' Equip_Existing under their actual numbers, disposed ones leave it, and the save is rewritten
-    ''' as &lt;save&gt;_Approved.
+    ''' J16: the save whose tags all stand in ApprovedTags is approved, past a save whose name has a
+    ''' space: kept tags join Equip_Existing under their actual numbers, disposed ones leave it, and
+    ''' the save is rewritten as &lt;save&gt;_Approved.
     ''' </summary>
     <Fact>
     Public Sub Approve_a_save()
         Fresh()
-        Saves.Make("SiteA")
+        Saves.Make("Site A")
         Table("CREATE TABLE Pair (ID COUNTER, Plant_No varchar(255), Purpose varchar(255)); INSERT INTO Pair VALUES (1, 'ST123-4567-PMP-1010', 'In Service'); INSERT INTO Pair VALUES (2, 'ST123-5100-TNK-1001', 'Dispose')")
         Dim book = Folder & "approved.xls"
         ExportTests.MakeBook(book, ("ApprovedTags", {New String() {"Proposed_Plant_No", "Actual_Plant_No", "EllipseID", "Parent_Plant_No"},
