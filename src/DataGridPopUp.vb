@@ -90,7 +90,6 @@ Public Class DataGridPopUp
         Me.CenterToScreen()
         ' The laid-out size becomes the floor, so the user can enlarge but not shrink the form.
         Me.MinimumSize = Me.Size
-        Me.AutoSize = False
         Me.Size = Me.MinimumSize
 
     End Sub

@@ -111,8 +111,7 @@ Public Class Equip_hierarchy
                 ' matching rows.
                 dt_temp = dt_SiteNames.Clone()
 
-                ' A pick from the list, not typing: filtering now would shrink the list under it.
-                If Site_list.SelectedIndex <> -1 AndAlso Site_list.Text = Site_list.GetItemText(Site_list.SelectedItem) Then Exit Sub
+                If Is_Pick(Site_list) Then Exit Sub
                 With Site_list
                     'this code looks up text entered and returns all items in the dataset containing the value typed
                     RemoveHandler Site_list.TextChanged, AddressOf CB_typing

@@ -337,8 +337,7 @@ Public Class Export_Window
                                 ' here whatever the machine's culture. Unparseable text is left
                                 ' unchanged.
                                 Dim dove As Date = Date.ParseExact(export_table(line)(search_column).ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
-                                Dim Tidy_Date As String = Format(dove, "dd/MM/yyyy")
-                                date_format = Date.ParseExact(Tidy_Date, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
+                                date_format = dove.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
                                 export_table(line)(search_column) = date_format
                             Catch ex As Exception
 

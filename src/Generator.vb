@@ -1837,8 +1837,7 @@ ResumeRemover:
             If Not startup Then
                 Dim Cons_data As DataTable = Nothing
                 Dim CB As ComboBox = DirectCast(sender, ComboBox)
-                ' A pick from the list, not typing: filtering now would shrink the list under it.
-                If CB.SelectedIndex <> -1 AndAlso CB.Text = CB.GetItemText(CB.SelectedItem) Then Exit Sub
+                If Is_Pick(CB) Then Exit Sub
                 ' Unhooked while the data source and text are reset, since both raise TextChanged
                 ' and would re-enter this handler.
                 RemoveHandler CB.TextChanged, AddressOf CB_typing

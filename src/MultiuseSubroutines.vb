@@ -1,4 +1,12 @@
 Module MultiuseSubroutines
+    ''' <summary>
+    ''' True when a typed-filter combo box shows its selected entry: a pick from the list, not
+    ''' typing, so filtering again would shrink the list under the pick.
+    ''' </summary>
+    Function Is_Pick(box As ComboBox) As Boolean
+        Return box.SelectedIndex <> -1 AndAlso box.Text = box.GetItemText(box.SelectedItem)
+    End Function
+
     Public Primary_Database As String = AppDomain.CurrentDomain.BaseDirectory & "Primary_Database.mdb"
 
     Public Class Calls

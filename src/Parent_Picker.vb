@@ -84,7 +84,6 @@ Public Class Parent_Picker
 
 		' Taken after all scaling, so the window cannot be shrunk below the laid-out size.
 		Me.MinimumSize = Me.Size
-		Me.AutoSize = False
 		' Set the resize anchoring on the current Frame selector
 		Me.AutoScaleMode = Windows.Forms.AutoScaleMode.Dpi
 		Me.Size = MinimumSize

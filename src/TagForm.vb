@@ -119,8 +119,7 @@ Public Class TagForm
                 'set variables to work
                 Dim dt_temp As System.Data.DataTable = Nothing
                 dt_temp = dtSite.Clone 'replicate function for datatable
-                ' A pick from the list, not typing: filtering now would shrink the list under it.
-                If cmbSites.SelectedIndex <> -1 AndAlso cmbSites.Text = cmbSites.GetItemText(cmbSites.SelectedItem) Then Exit Sub
+                If Is_Pick(cmbSites) Then Exit Sub
                 With cmbSites
                     ' The handler is detached so that resetting DataSource and Text below does not
                     ' re-enter this method.
