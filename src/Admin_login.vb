@@ -13,7 +13,8 @@ Public Class Admin_login
 
     Private Sub Pass_txtbox_TextChanged(sender As Object, e As KeyPressEventArgs) Handles Pass_txtbox.KeyPress
         Dim txt As TextBox = CType(sender, TextBox)
-        Dim CorrectPass As String = "DForm!23"
+        ' The setting holds the SHA-256 of the password, so the password itself is in no file.
+        Dim CorrectPass As String = My.Settings.AdminPasswordHash
         Dim Filter As String = "abcdefghijklmnopqrstuvwxyz1234567890!"
         ' On an empty box, reset and stop, since Strings.Left with length -1 throws.
         If Asc(e.KeyChar) = 8 Then 'Backspace
@@ -45,7 +46,7 @@ Public Class Admin_login
             End If
         End If
         ' Runs after every key, so a match opens the options without pressing Return.
-        If pass = CorrectPass Then
+        If BitConverter.ToString(Security.Cryptography.SHA256.Create().ComputeHash(System.Text.Encoding.UTF8.GetBytes(pass))).Replace("-", "") = CorrectPass Then
             Dim ao As New Admin_Options()
             ao.Show()
             Me.Close()

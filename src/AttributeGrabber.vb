@@ -531,6 +531,10 @@ Public Class AttributeGrabber
         ' The flag and positions must be reset before Show_attributes. This makes the first field
         ' record the page start and drawing begin at the top left.
         First_attribute = True
+        ' A Next Page button left by another plant would keep that plant's start.
+        For Each btn In Me.Controls.OfType(Of Button)().Where(Function(b) b.Name = "Next_Page").ToList()
+            btn.Dispose()
+        Next
         Attributes.Controls.Clear()                                                                     'clear the groupbox
         Posy = 25 * YRatio
         Posx = 10 * xRatio
@@ -828,8 +832,8 @@ Public Class AttributeGrabber
                 For Each Ctrl As Control In Attributes.Controls
                     ' Only controls whose Tag is a column name recorded by AttrList are copied.
                     ' The date picker's Tag ends in "_" and labels carry no Tag, so neither is
-                    ' written.
-                    If Attr_Names.Contains(Ctrl.Tag) Then
+                    ' written, nor is the pick button's caption while no parent is shown.
+                    If Attr_Names.Contains(Ctrl.Tag) AndAlso Not (TypeOf Ctrl Is Button AndAlso Ctrl.Text = "Pick Parent") Then
                         Dr_row.Item(Ctrl.Tag) = Ctrl.Text
                     End If
                 Next
@@ -848,11 +852,13 @@ Public Class AttributeGrabber
         Dim _data As String
         Using OleDB_Connect As New OleDbConnection(ConnectionString)
             OleDB_Connect.Open()
+            ' The delete and the inserts commit together. If an insert fails, the table keeps its
+            ' old rows.
+            Dim save_tx As OleDbTransaction = OleDB_Connect.BeginTransaction()
 
             Using cmd As New OleDbCommand()               'delete all values first
                 cmd.Connection = OleDB_Connect
-                ' The delete and each insert commit on their own. If an insert fails, the table
-                ' keeps only the rows written before it.
+                cmd.Transaction = save_tx
                 cmd.CommandText = "DELETE * FROM [" & Current_Save & "];"
                 Try
                     cmd.ExecuteNonQuery()
@@ -875,6 +881,7 @@ Public Class AttributeGrabber
                 Next
                 Using cmd As New OleDbCommand()
                     cmd.Connection = OleDB_Connect
+                    cmd.Transaction = save_tx
                     cmd.CommandText = "INSERT INTO [" & Current_Save & "] VALUES " & _data
                     For k = 0 To Attribute_holder.Columns.Count - 1
                         ' OLE DB binds "?" parameters by position, so the name passed here is not
@@ -884,12 +891,14 @@ Public Class AttributeGrabber
                     Try
                         cmd.ExecuteNonQuery()
                     Catch ex As Exception
+                        save_tx.Rollback()
                         MsgBox(ex.Message)              'error message
                         MsgBox("Data was not saved")
                         Exit Sub
                     End Try
                 End Using
             Next
+            save_tx.Commit()
             OleDB_Connect.Close()
         End Using
         MsgBox("Data Saved under: " & Current_Save)
@@ -933,6 +942,8 @@ Public Class AttributeGrabber
         Dim _holdersender As Button = sender
         Dim Next_selection As Integer = 0
         Dim New_selection As New List(Of TreeNode)
+        ' The plant is found by its text below, so the tree shows plant numbers first.
+        If Tree_TagSwitch.Text <> "Tag -> Desc" Then Tree_TagSwitch.PerformClick()
         If _holdersender.Text = "Next Page" Then
             Next_selection = NP_StartAttribute
             For Each atr As Control In Me.Controls
@@ -1006,6 +1017,7 @@ End_next_:  Me.Controls.Remove(_holdersender)                                   
         Dim Attr_Len As Integer = 100
 
         For i = attr_num To DT_Attributes.Columns.Count - 1
+            Attr_Len = 100
             If (selection)(0).Item(i).ToString = "M" Then
                 Dim text_holder As String = sel_attributes(0).Item(DT_Attributes.Columns.Item(i).ColumnName).ToString
                 Dim Value_Restriction = "null"
@@ -1013,8 +1025,7 @@ End_next_:  Me.Controls.Remove(_holdersender)                                   
                     Dim entry_restrict() As DataRow = Ref_Restriction.Select("[Attribute Display] = '" & DT_Attributes.Columns.Item(i).ColumnName.ToString & "'")
                     Value_Restriction = entry_restrict(0).Item("Restriction Type").ToString
                     ' With no restriction row, the exception is ignored and the type stays "null",
-                    ' so no key filter is added. Attr_Len is declared outside the loop and keeps
-                    ' the last length found, or 100 before any.
+                    ' so no key filter is added and Attr_Len stays 100.
                     Attr_Len = entry_restrict(0).Item("Length")
                 Catch ex As Exception
                 End Try

@@ -24,6 +24,8 @@ Public NotInheritable Class AttributeManager
     End Sub
     Public Shared Sub Refresh_data()
         Try
+            ' The nodes are found by plant number, so the tree shows plant numbers first.
+            If Attr.Tree_TagSwitch.Text <> "Tag -> Desc" Then Attr.Tree_TagSwitch.PerformClick()
 
             ' VB compares Nothing here as an empty string, so an empty selection also takes the
             ' Else branch and only refreshes tags.
@@ -40,8 +42,8 @@ Public NotInheritable Class AttributeManager
                     End If
                 Next
 
-                ' If no node matched the selection, this indexing throws and the empty Catch ends
-                ' the refresh before any tag is set.
+                ' If no node matched the selection, this indexing throws and the Catch reports it and
+                ' ends the refresh before any tag is set.
                 Dim _cur_tag As TreeNode = _list_cur(0)
 
                 For U = 0 To Attr.Attribute_holder.Rows.Count - 1
@@ -63,8 +65,8 @@ Public NotInheritable Class AttributeManager
                         Next
 
                         ' The tag becomes "Desc1, Desc2", for example Desc1 "Pump" and Desc2
-                        ' "Main" give "Pump, Main".
-                        _list_seg(0).Tag = attr_found(0)("Desc1").ToString + ", " + attr_found(0)("Desc2").ToString
+                        ' "Main" give "Pump, Main". A plant left out of the tree is passed over.
+                        If _list_seg.Count > 0 Then _list_seg(0).Tag = attr_found(0)("Desc1").ToString + ", " + attr_found(0)("Desc2").ToString
                     End If
                 Next
 
@@ -92,13 +94,14 @@ Public NotInheritable Class AttributeManager
                             End If
                         Next
 
-                        _list_seg(0).Tag = attr_found(0)("Desc1").ToString + ", " + attr_found(0)("Desc2").ToString
+                        If _list_seg.Count > 0 Then _list_seg(0).Tag = attr_found(0)("Desc1").ToString + ", " + attr_found(0)("Desc2").ToString
                     End If
                 Next
             End If
 
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
         ' This runs even when the refresh above failed.

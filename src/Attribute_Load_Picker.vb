@@ -149,8 +149,7 @@ Public Class Attribute_Load_Picker
 
             If MsgBox("Are you sure you wish to delete " & tbl_name.Text & " from your save list?" & vbLf & vbLf & "WARNING: This action cannot be undone.",
                       MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                Delete_tbl(tbl_name.Text)
-                MsgBox(tbl_name.Text & " has been deleted.")
+                If Delete_tbl(tbl_name.Text) Then MsgBox(tbl_name.Text & " has been deleted.")
 
                 ' The list is rebuilt from the database, so it shows what the drop actually left.
                 Refresh_lbls()
@@ -165,12 +164,15 @@ Public Class Attribute_Load_Picker
     End Sub
 
 
-    Private Sub Delete_tbl(tbl_name As String)
+    ''' <summary>
+    ''' True when the table was dropped.
+    ''' </summary>
+    Private Function Delete_tbl(tbl_name As String) As Boolean
 
         ' The name is wrapped in [ ] below, so a "]" would end the identifier early. Such names
         ' are skipped without a message.
         If tbl_name Is Nothing OrElse tbl_name.Contains("]") Then
-            Return
+            Return False
         End If
 
         Dim s As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;"
@@ -193,13 +195,14 @@ Public Class Attribute_Load_Picker
                     cmdDropTable.ExecuteNonQuery()
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    Return False
                 End Try
 
             End Using
             drop_connection.Close()
         End Using
-
-    End Sub
+        Return True
+    End Function
 
     Private Sub Refresh_lbls()
         GB1.Controls.Clear()
@@ -217,6 +220,7 @@ Public Class Attribute_Load_Picker
                 Saves.Add(data_tb.Rows(V).Item(2).ToString)
             End If
         Next
+        Pg_numbs.Clear()
         Pg_numbs.Add(0)
         Dim pos As Integer = 50
         N_Button.Visible = False
@@ -292,8 +296,8 @@ Public Class Attribute_Load_Picker
                 If Pg_numbs(Pg_numbs.Count - 3) = 0 Then
                     P_Button.Visible = False
                 End If
-                Pg_numbs.Remove(Pg_numbs(Pg_numbs.Count - 1))
-                Pg_numbs.Remove(Pg_numbs(Pg_numbs.Count - 1))
+                Pg_numbs.RemoveAt(Pg_numbs.Count - 1)
+                Pg_numbs.RemoveAt(Pg_numbs.Count - 1)
                 If Pg_numbs.Count = 0 Then
                     Pg_numbs.Add(0)
                 End If

@@ -151,6 +151,10 @@ Public Class DataGridPopUp
         If col Like "AR*" Then
         ElseIf col = "ParentPlant" Then
             Dim parent As TextBox = e.Control
+            ' The shared edit box may still carry another column's key filter.
+            RemoveHandler parent.KeyPress, AddressOf Alpha_only
+            RemoveHandler parent.KeyPress, AddressOf AlphaNumeric
+            RemoveHandler parent.KeyPress, AddressOf Num_only
             AddHandler parent.Leave, AddressOf Leave_parent
         ElseIf col = "Plant_No" Or col = "Purpose" Or col = "ID" Then
             MsgBox("You cannot change '" & col & "'")
@@ -177,10 +181,9 @@ Public Class DataGridPopUp
 
     Private Sub Leave_parent(sender As Object, e As EventArgs)
         Dim parents_check As TextBox = sender
-        ' The grid row index is used as the DataTable row index, so this holds only while both
-        ' share the same order.
+        ' The plant is read from the grid row, whose order a sort may have changed.
         Dim row As Integer = DataGridView1.CurrentCell.RowIndex
-        Dim code As String = Attribute_holder.Rows(row)("Plant_No").ToString
+        Dim code As String = DataGridView1.Rows(row).Cells("Plant_No").Value.ToString
         ' The site is the plant code text before its first dash and narrows the database query.
         Dim site As String = Strings.Left(code, code.IndexOf("-"))
         Dim parent_table As New DataTable
@@ -211,6 +214,7 @@ Public Class DataGridPopUp
                     OleDbDataAdapter.Fill(parent_table)
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    RemoveHandler parents_check.Leave, AddressOf Leave_parent
                     Exit Sub
                 End Try
                 connection.Close()

@@ -86,9 +86,9 @@ Public Class Equip_hierarchy
                 RemoveHandler Site_list.TextChanged, AddressOf CB_typing
                 Dim dt As DataTable = CType(.DataSource, DataTable)
                 ' Matches sites whose Site_Desc contains the typed text anywhere. When more than
-                ' one site matches, the first is selected.
+                ' one site matches, or one matches typed text, the first is selected.
                 Dim dr_selected() As DataRow = dt.Select(String.Format("Site_Desc LIKE '*{0}*'", Site_list.Text))
-                If dr_selected.Count > 1 Then
+                If dr_selected.Count > 1 Or (dr_selected.Count = 1 And .SelectedIndex = -1) Then
                     .SelectedIndex = 0
                 End If
                 AddHandler Site_list.TextChanged, AddressOf CB_typing
@@ -99,8 +99,10 @@ Public Class Equip_hierarchy
             cb.DroppedDown = False
             cb.DataSource = Nothing
             cb.Select()
+            AddHandler Site_list.TextChanged, AddressOf CB_typing
         Catch y As Exception
             MsgBox(y.Message)
+            AddHandler Site_list.TextChanged, AddressOf CB_typing
         End Try
     End Sub
     Private Sub CB_typing(sender As Object, e As EventArgs) Handles Site_list.TextChanged
@@ -136,8 +138,9 @@ Public Class Equip_hierarchy
                     AddHandler Site_list.TextChanged, AddressOf CB_typing
                 End With
             End If
-        Catch x As SyntaxErrorException
+        Catch x As InvalidExpressionException
             MsgBox("Syntax error" & vbLf & x.Message)
+            AddHandler Site_list.TextChanged, AddressOf CB_typing
         End Try
     End Sub
     ''' <summary>
@@ -199,6 +202,10 @@ Public Class Equip_hierarchy
             ' With no bound selection, the site code is the text before the first hyphen, for
             ' example "1234-North" gives "1234".
             Dim s_N As Integer = InStr(Site_list.Text, "-") - 1
+            If s_N < 0 Then
+                MsgBox("Invalid selection, choose from list.")
+                Exit Sub
+            End If
             Site = Microsoft.VisualBasic.Left(Site_list.Text, s_N)
         End If
         Dim PROVIDER As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;"

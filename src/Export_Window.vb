@@ -244,7 +244,7 @@ Public Class Export_Window
         System.Threading.Thread.Sleep(700)
 
         ExportProg.UpdateLabel_1("Creating Export Table")
-        ExportProg.Set_Bar_max(export_table.Rows.Count)
+        ExportProg.Set_Bar_max(export_tbl.Rows.Count)
 
         For Each tag_row As DataRow In export_tbl.Rows
             export_table.Rows.Add()
@@ -312,7 +312,7 @@ Public Class Export_Window
                                     ' regional settings. On failure Disposal_Date is left as it
                                     ' was.
                                     Dim today_date As Date = Convert.ToDateTime(Today.ToShortDateString.ToString)
-                                    Dim Tidy_Date As String = Format(today_date, "dd/MM/yyyy")
+                                    Dim Tidy_Date As String = today_date.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
                                     Dim todayDateParse As Date = Date.ParseExact(Tidy_Date, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
                                     dispose_date = todayDateParse.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
                                     export_table(line)("Disposal_Date") = dispose_date
@@ -347,8 +347,8 @@ Public Class Export_Window
 
                         ' The lookup table name is the part before the first "_" or the first
                         ' space, whichever is shorter: "AR12_Type Code" gives "AR12_Type" by space
-                        ' and "AR12" by underscore, so "AR12". With no "_", Strings.Left gets a
-                        ' length of -1 and throws, and the catch falls back to the space.
+                        ' and "AR12" by underscore, so "AR12". With no "_" or no space, Strings.Left
+                        ' gets a length of -1 and throws, and the catch takes the one there is.
                         If search_column Like "AR*" Then
                             If export_table(line)(search_column) <> "" Then
                                 Dim search_dbase As String
@@ -361,7 +361,7 @@ Public Class Export_Window
                                         search_dbase = spaceGrab
                                     End If
                                 Catch ex As Exception
-                                    search_dbase = Strings.Left(search_column, search_column.IndexOf(" "))
+                                    search_dbase = Strings.Left(search_column, Math.Max(search_column.IndexOf(" "), search_column.IndexOf("_")))
                                 End Try
 
                                 For Each dt As System.Data.DataTable In ds.Tables
@@ -414,7 +414,7 @@ Public Class Export_Window
                 Dim dispose_date As String = Nothing
                 Try
                     Dim today_date As Date = Convert.ToDateTime(Today.ToShortDateString.ToString)
-                    Dim Tidy_Date As String = Format(today_date, "dd/MM/yyyy")
+                    Dim Tidy_Date As String = today_date.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
                     dispose_date = Date.ParseExact(Tidy_Date, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
                     export_table(line)("Disposal_Date") = dispose_date
                 Catch ex As Exception
@@ -564,6 +564,8 @@ Public Class Export_Window
             Data_adapter.Fill(New_table)
             prime_Connection.Close()
         Catch ex As Exception
+            prime_Connection.Close()
+            MsgBox(ex.Message)
             Return New_table
         End Try
 
@@ -588,7 +590,8 @@ Public Class Export_Window
         Dim data_file As DataTable = Nothing
         '       SQL SELECT FROM DYANAMIC NAME DATABASE
         Try
-            ' A missing table does not throw here; it yields an empty Tags sheet.
+            ' A missing table does not throw here; Extract_data reports it and it yields an empty
+            ' Tags sheet.
             data_file = TryCast(Extract_data("SELECT * FROM [" & ExportName.Text & "]"), DataTable)
         Catch ex As Exception
             MsgBox("Cannot access Data" + vbLf + ex.Message)
@@ -628,11 +631,18 @@ Public Class Export_Window
             exSheet.Cells.EntireColumn.AutoFit()
         Next
         ' The file is saved in the format "Excel 8.0" reads, and Excel is closed before the OLE DB
-        ' connection writes the rows.
-        exBook.SaveAs(strOut, Microsoft.Office.Interop.Excel.XlFileFormat.xlWorkbookNormal,
-                      Missing.Value, Missing.Value, Missing.Value, False, Microsoft.Office.Interop.Excel.XlSaveAsAccessMode.xlNoChange,
-                      Missing.Value, Missing.Value, Missing.Value,
-                      Missing.Value, Missing.Value)
+        ' connection writes the rows. A failed save closes Excel too.
+        Try
+            exBook.SaveAs(strOut, Microsoft.Office.Interop.Excel.XlFileFormat.xlWorkbookNormal,
+                          Missing.Value, Missing.Value, Missing.Value, False, Microsoft.Office.Interop.Excel.XlSaveAsAccessMode.xlNoChange,
+                          Missing.Value, Missing.Value, Missing.Value,
+                          Missing.Value, Missing.Value)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            exBook.Close(False, Missing.Value, Missing.Value)
+            exApp.Quit()
+            Return
+        End Try
 
         '#########################################################################################################################################
         '       Save data from table to new MS Excel sheet

@@ -471,8 +471,9 @@ Public Class Generator
             E9TagLbl.Location = New Point(TagX, TagY)
             CorrectTag.Location = New Point(E9TagLbl.Location.X, E9TagLbl.Location.Y + 1.1 * E9TagLbl.Height)
             Me.Cursor = Cursors.Default
-            E9TagLbl.Visible = True
-            CorrectTag.Visible = True
+            ' Past 999 Sequence leaves Tag behind the text, and the label stays hidden.
+            E9TagLbl.Visible = E9TagLbl.Text = E9TagLbl.Tag
+            CorrectTag.Visible = E9TagLbl.Text = E9TagLbl.Tag
         Catch ex As IndexOutOfRangeException
 
             ' Clearing DataSource empties the filtered lists, which refill when the user types
@@ -656,7 +657,7 @@ Public Class Generator
         ' Node text must hold plant numbers, not descriptions, before any comparison with tag
         ' text.
         If Tree_TagSwitch.Text <> "Tag -> Desc" Then Tree_TagSwitch.PerformClick()
-        For Each n As TreeNode In Created_tree.Nodes
+        For Each n As TreeNode In Created_tree.Nodes.Cast(Of TreeNode).SelectMany(Function(p) p.Nodes.Cast(Of TreeNode))
 
             If E9TagLbl.Text = n.Text Then
                 MsgBox("Error, this value has already been entered. Try another.")
@@ -695,6 +696,9 @@ Public Class Generator
                     Eq_Acr = "PRO"
                 End If
                 PurArr = dt_Equip_Types.Select("Equip_ACR like '*" & Eq_Acr & "*'")
+                ' Select does not throw on no match, so an unknown acronym is sent to the fallback
+                ' here; Dispose reads no type.
+                If PurArr.Count = 0 And Pur_CB.Text <> "Dispose" Then Throw New IndexOutOfRangeException
 
             Catch ex As Exception
 
@@ -742,8 +746,8 @@ Public Class Generator
 
             Record_toTree(Pur_CB.Text, Existing_String, Desc1, Desc2)
 
-            ' The ID is one more than the current row count of Created_Tags.
-            Dim NumberID As Integer = Created_Tags.Rows.Count + 1
+            ' The ID is one more than the highest ID in Created_Tags, so a removed row frees none.
+            Dim NumberID As Integer = Created_Tags.AsEnumerable().Select(Function(r) Val(r("ID").ToString)).DefaultIfEmpty().Max() + 1
             Dim Stalk As DataRow = Created_Tags.NewRow()
 
             For Each c As DataColumn In Created_Tags.Columns
@@ -819,7 +823,7 @@ Public Class Generator
                     Record_toTree("Dispose", PP, DE1, DE2)
 
                     'Adds the correct information to the created Tags Table for use later in Generating Tags in a Sheet
-                    Dim ID As Integer = Created_Tags.Rows.Count + 1
+                    Dim ID As Integer = Created_Tags.AsEnumerable().Select(Function(r) Val(r("ID").ToString)).DefaultIfEmpty().Max() + 1
                     Dim Steward As DataRow = Created_Tags.NewRow()
                     For Each y As DataColumn In Created_Tags.Columns
                         If y.ColumnName = "Equipment Number" Then
@@ -859,7 +863,7 @@ Public Class Generator
                 Exit Sub
             End If
 
-            For Each n As TreeNode In Created_tree.Nodes
+            For Each n As TreeNode In Created_tree.Nodes.Cast(Of TreeNode).SelectMany(Function(p) p.Nodes.Cast(Of TreeNode))
 
                 If Code = n.Text Then
                     MsgBox("Error, this value has already been entered. Try another.")
@@ -919,7 +923,7 @@ Public Class Generator
                     'Adds record to the 'tree'
                     Record_toTree(Pur_CB.Text, Code, Desc_1, Desc_2)
 
-                    Dim ID As Integer = Created_Tags.Rows.Count + 1
+                    Dim ID As Integer = Created_Tags.AsEnumerable().Select(Function(r) Val(r("ID").ToString)).DefaultIfEmpty().Max() + 1
                     Dim Stalk As DataRow = Created_Tags.NewRow()
                     For Each c As DataColumn In Created_Tags.Columns
 
@@ -1393,10 +1397,13 @@ Public Class Generator
                 If Current_Save Is Nothing Then
                     Dim savedname As String = InputBox(saveq, "Save as", "Tags for " & CStr(Site_CB.SelectedValue))
                     Access_Save(savedname, "New")
+                    ' Access_Save clears ChangesMade only when the save went through.
+                    If ChangesMade Then Exit Sub
                     Add_Saves(savedname)
                     MsgBox("Data Saved under: " & Current_Save)
                 Else
                     Access_Save(Current_Save, "Existing")
+                    If ChangesMade Then Exit Sub
                     MsgBox("Data Saved under: " & Current_Save)
 
                 End If
@@ -1908,8 +1915,9 @@ ResumeRemover:
                 Me.Cursor = Cursors.Default
                 AddHandler CB.TextChanged, AddressOf CB_typing
             End If
-        Catch ex As SyntaxErrorException
+        Catch ex As InvalidExpressionException
             MsgBox("Syntax error" & vbLf & ex.Message)
+            AddHandler DirectCast(sender, ComboBox).TextChanged, AddressOf CB_typing
         End Try
 
     End Sub
@@ -1990,7 +1998,7 @@ ResumeRemover:
             End If
 
             If Not Asc(e.KeyChar) = Keys.Back Then
-                If Asc(e.KeyChar) = Keys.Enter Then
+                If Not Asc(e.KeyChar) = Keys.Enter Then
                     Dim allow As String = "abcdefghijklmnopqrstuvwxyz1234567890- "
                     If Not allow.Contains(e.KeyChar.ToString.ToLower) Then
                         e.KeyChar = Chr(0)
@@ -2028,6 +2036,10 @@ ResumeRemover:
             End If
 
             If search.Count > 0 Then chck = True
+            If Not chck Then
+                MsgBox("Invalid selection, choose from list.")
+                cbox.Select()
+            End If
         Catch ex As ArgumentOutOfRangeException
             Dim cbox As ComboBox = DirectCast(sender, ComboBox)
             MsgBox("Invalid selection, choose from list.")
@@ -2119,6 +2131,7 @@ ResumeRemover:
             For Each c As Control In Me.Controls
                 If c.Name = "ChangeParent" Then
                     Me.Controls.Remove(c)
+                    c.Dispose()
                     Exit For
                 End If
 

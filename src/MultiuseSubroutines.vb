@@ -16,8 +16,8 @@ Module MultiuseSubroutines
             save.RemoveAutoSave()
 
             ' The name carries the current date and time text, so each automatic save gets its own
-            ' table, formatted by the current culture.
-            Dim SaveName As String = "AutoSave_" + Date.Now.ToString
+            ' table. The invariant format has no periods, which a table name cannot hold.
+            Dim SaveName As String = "AutoSave_" + Date.Now.ToString(Globalization.CultureInfo.InvariantCulture)
 
             save.SaveWork(SaveName, dtSave, "New")
         End Sub
@@ -149,6 +149,8 @@ Module MultiuseSubroutines
                         command.ExecuteNonQuery()
                     Catch ex As Exception
                         MsgBox(ex.Message())
+                        ' The old rows are still there, so nothing is added to them.
+                        Exit Sub
                     End Try
                 End Using
 

@@ -56,10 +56,10 @@ Public Class Options_Window
                 t.Height = CInt(t.Height * yratio)
             End If
             If t.GetType.GetProperty("Top").CanRead Then
-                t.Top = CInt(t.Top * xratio)
+                t.Top = CInt(t.Top * yratio)
             End If
             If t.GetType.GetProperty("Left").CanRead Then
-                t.Left = CInt(t.Left * yratio)
+                t.Left = CInt(t.Left * xratio)
             End If
             If t.GetType.GetProperty("Font").CanRead Then
                 t.Font = New Font("Microsoft Sans Serif", fontsize, FontStyle.Regular)
@@ -527,7 +527,7 @@ Public Class Options_Window
 
             ' The new table gets the "_Approved" suffix, which the skip list above excludes from
             ' later approval runs.
-            Load_save(dt2, dbTableName + "_Approved", db_Ellipse)
+            If Not Load_save(dt2, dbTableName + "_Approved", db_Ellipse) Then Exit Sub
 
             MsgBox("Save " & dbTableName & " has been resaved as " & dbTableName & "_Approved")
 
@@ -616,8 +616,7 @@ Public Class Options_Window
             MsgBox("Enter Valid Name")
             Exit Sub
         Else
-            Load_save(dt2, ellipseTag, strDBConn)
-            MsgBox("Save has been imported as: " & ellipseTag)
+            If Load_save(dt2, ellipseTag, strDBConn) Then MsgBox("Save has been imported as: " & ellipseTag)
             Exit Sub
         End If
 
@@ -628,9 +627,10 @@ Bad_file:
 
     ''' <summary>
     ''' Writes dt as a table named str into the database of dbCon. str and every column name pass
-    ''' through Bracket_Name, which throws on brackets.
+    ''' through Bracket_Name, which throws on brackets. A table that cannot be created, such as
+    ''' one whose name is taken, is reported and False returned with nothing written.
     ''' </summary>
-    Private Sub Load_save(ByVal dt As DataTable, ByVal str As String, ByVal dbCon As String)
+    Private Function Load_save(ByVal dt As DataTable, ByVal str As String, ByVal dbCon As String)
         'This can be placed back into the search so that it creates a new
         'table in the database, that is a loaded save for future searches
 
@@ -671,6 +671,8 @@ Bad_file:
                 Try
                     Command.ExecuteNonQuery()
                 Catch ex As Exception
+                    MsgBox(ex.Message)
+                    Return False
                 End Try
 
                 'and then to insert all the rows, inserts the datatable
@@ -702,7 +704,8 @@ Bad_file:
             Connection.Close()
         End Using
 
-    End Sub
+        Return True
+    End Function
 
 
     Private Sub Delete_tbl(ByVal tbl_name As String)

@@ -139,7 +139,7 @@ Public Class Parent_Picker
 				' Reached when no row has Plant_No equal to Site, because select__(0) then throws.
 				' The root is added with no Tag and no children.
 				MsgBox("Site not found - creating new site with: " & Site)
-				FDataTree.Nodes.Add(Site)
+				If Not FDataTree.Nodes.ContainsKey(Site) Then FDataTree.Nodes.Add(Site)
 			End Try
 		Else : Dim select_ As String = "Parent_Plant_No = " & "'" & Parent_ID & "'"
 			Dim row_set As DataRow() = table.Select(select_)

@@ -214,7 +214,7 @@ Partial Class TagForm
         Me.txtCSeq.Name = "txtCSeq"
         Me.txtCSeq.Size = New System.Drawing.Size(81, 20)
         Me.txtCSeq.TabIndex = 12
-        Me.txtCSeq.UseSystemPasswordChar = True
+        Me.txtCSeq.UseSystemPasswordChar = False
         '
         'btnAdd
         '

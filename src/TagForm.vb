@@ -55,8 +55,8 @@ Public Class TagForm
         Dim dbProvider As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;" 'initialises values to connection statement
         Dim dbSource As String = "Data Source =" & dbFileLocation
         dbConnection.ConnectionString = dbProvider & dbSource 'builds connection string to open database
-        ' Any failure while filling leaves the earlier tables filled and the later ones empty. The
-        ' Finally still closes the connection, even after Exit Sub.
+        ' Any failure while filling is shown and leaves the earlier tables filled and the later ones
+        ' empty. The Finally still closes the connection, even after Exit Sub.
         Try 'try to connect and pull new values, if not existing just continue code as normal.
             Try
                 dbConnection.Open()
@@ -72,7 +72,7 @@ Public Class TagForm
                 dbCMDList.Fill(dt(i)) ''fill datatable with dataset inside (copied during Query function).
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message)
 
         Finally
             dbConnection.Close()
@@ -146,8 +146,9 @@ Public Class TagForm
                     AddHandler .TextChanged, AddressOf cmbSitesTyping 'reapply the handle statement
                 End With
             End If
-        Catch ex As SyntaxErrorException
+        Catch ex As InvalidExpressionException
             MsgBox("Syntax error" & vbLf & ex.Message)
+            AddHandler cmbSites.TextChanged, AddressOf cmbSitesTyping
         End Try
     End Sub
     Private Sub AddNodes(ByVal nodes As TreeNodeCollection, ByVal table As DataTable, ByVal Parent_ID As String, ByVal Site As String)
@@ -206,9 +207,9 @@ Public Class TagForm
         Dim fields() As String = Tagback.Split("-")
         If fields.Count > 3 Then
             cmbProcess.SelectedValue = fields(1)
-            cmbProcess.Text = cmbProcess.SelectedText
+            cmbProcess.Text = cmbProcess.GetItemText(cmbProcess.SelectedItem)
             cmbEquip.SelectedValue = fields(2)
-            cmbEquip.ResetText()
+            cmbEquip.Text = cmbEquip.GetItemText(cmbEquip.SelectedItem)
             txtSeq.Text = fields(3)
 
         ElseIf fields.Count > 1 Then

@@ -48,6 +48,13 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         ''' <summary>
+        ''' Statements on this connection belong to the transaction until it commits or rolls back.
+        ''' </summary>
+        Public Function BeginTransaction() As OleDbTransaction
+            Return New OleDbTransaction(_db.BeginTransaction())
+        End Function
+
+        ''' <summary>
         ''' "Tables": one row per user table, in name order; column 2 is the name.
         ''' </summary>
         Public Function GetSchema(collectionName As String, restrictionValues As String()) As DataTable
@@ -112,6 +119,9 @@ Namespace Global.System.Data.OleDb
                 Return rows.Rows.Count
             End If
             If _workbook IsNot Nothing Then Return AddSheetRow(sql, values)
+            ' Jet refuses an empty table name and one that holds a period.
+            Dim created As Match = Regex.Match(sql, "^\s*CREATE\s+TABLE\s+\[([^\]]*)\]", RegexOptions.IgnoreCase)
+            If created.Success AndAlso (created.Groups(1).Value.Trim() = "" OrElse created.Groups(1).Value.Contains(".")) Then Throw New InvalidOperationException("'" & created.Groups(1).Value & "' is not a valid table name.")
 
             Using command As New SqliteCommand(Regex.Replace(sql, "^\s*DELETE\s+\*\s+FROM", "DELETE FROM", RegexOptions.IgnoreCase), _db)
                 Bind(command, values)
@@ -223,6 +233,7 @@ Namespace Global.System.Data.OleDb
         Public Property Connection As OleDbConnection
         Public Property CommandText As String
         Public Property CommandType As CommandType = CommandType.Text
+        Public Property Transaction As OleDbTransaction
         Public ReadOnly Property Parameters As New OleDbParameterCollection
 
         Public Function ExecuteNonQuery() As Integer
@@ -230,6 +241,22 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
+    End Class
+
+    Public Class OleDbTransaction
+        Private ReadOnly _transaction As SqliteTransaction
+
+        Friend Sub New(transaction As SqliteTransaction)
+            _transaction = transaction
+        End Sub
+
+        Public Sub Commit()
+            _transaction.Commit()
+        End Sub
+
+        Public Sub Rollback()
+            _transaction.Rollback()
         End Sub
     End Class
 

@@ -28,6 +28,18 @@ Namespace My
                 Return CType(Me("AutoSaveSetting"), Integer)
             End Get
         End Property
+
+        ''' <summary>
+        ''' SHA-256 of the admin password, as 64 upper-case hex digits.
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("2D18D67BC60868425E71090EA9FFE2C7B1FFAC9E78B729E35F7D07837A1B0F78")>
+        Public ReadOnly Property AdminPasswordHash() As String
+            Get
+                Return CType(Me("AdminPasswordHash"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
