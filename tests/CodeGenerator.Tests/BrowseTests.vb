@@ -15,7 +15,25 @@ Public Class BrowseTests
     End Sub
 
     ''' <summary>
-    ''' J18: the site's tree follows the parent links of Equip_Existing.
+    ''' Text that makes no filter, typed or left in the box, is reported, and typing goes on
+    ''' filtering.
+    ''' </summary>
+    Private Sub TypeUnfiltered(box As ComboBox, leave As Boolean)
+        For Each typed In {"o'", "["}
+            Start(Sub() box.Text = typed)
+            Assert.StartsWith("Syntax error", Answer())
+            Finish()
+        Next
+        If leave Then
+            Start(Sub() Raise(box, "OnLeave", EventArgs.Empty))
+            Answer()
+            Finish()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' J18: the site's tree follows the parent links of Equip_Existing; a site typed in part and
+    ''' left is viewed.
     ''' </summary>
     <Fact>
     Public Sub Equipment_hierarchy()
@@ -34,6 +52,20 @@ Public Class BrowseTests
         Dim tree = OnForm(viewer, Function() Texts(viewer.Asset_list.Nodes))
         Assert.Equal(9, tree.Count)
         Assert.Equal({"ST123-4567-PMP-1001 || Pump", "ST123-4567-MTR-1001 || Motor", "ST123-4567-VLV-1001 || Valve"}, tree.Skip(2).Take(3))
+        TypeUnfiltered(viewer.Site_list, True)
+        OnForm(viewer, Sub()
+                           viewer.Site_list.Text = "Hill"
+                           Raise(viewer.Site_list, "OnLeave", EventArgs.Empty)
+                           viewer.Go_button.PerformClick()
+                       End Sub)
+        Assert.Equal("SP007 || Hill Pump Station", OnForm(viewer, Function() viewer.Asset_list.Nodes(0).Text))
+        Start(Sub()
+                  viewer.Site_list.Text = "Lake"
+                  Raise(viewer.Site_list, "OnLeave", EventArgs.Empty)
+                  viewer.Go_button.PerformClick()
+              End Sub)
+        Assert.Equal("Invalid selection, choose from list.", Answer())
+        Finish()
     End Sub
 
     ''' <summary>
@@ -58,7 +90,7 @@ Public Class BrowseTests
 
     ''' <summary>
     ''' J20: leaving the site box builds the site's asset tree; a selected tag fills the Selected
-    ''' Tag box, and "Add Child +" shows the child box.
+    ''' Tag box and its process and equipment, and "Add Child +" shows the child box.
     ''' </summary>
     <Fact>
     Public Sub Tag_browser()
@@ -70,6 +102,10 @@ Public Class BrowseTests
                                     End Function)
         Start(Sub() menu.TagBrowser_Butt.PerformClick())
         Dim browser = WaitFor(Of TagForm)(Function(t) t.Initialised)
+        TypeUnfiltered(browser.cmbSites, False)
+        OnForm(browser, Sub() PickSite(browser.cmbSites, "Northfield"))
+        OnForm(browser, Sub() browser.treAssets.SelectedNode = browser.treAssets.Nodes.Find("ST123-4567-PMP-1001", True).Single())
+        Assert.Equal({"4567 - Water Treatment", "PMP - Pump", "1001"}, OnForm(browser, Function() {browser.cmbProcess.Text, browser.cmbEquip.Text, browser.txtSeq.Text}))
         OnForm(browser, Sub() PickSite(browser.cmbSites, "Eastbrook"))
         Assert.Equal({"RES0042 || Eastbrook Reservoir", "RES0042-TNK-1001 || Tank"}, OnForm(browser, Function() Texts(browser.treAssets.Nodes)))
         OnForm(browser, Sub()

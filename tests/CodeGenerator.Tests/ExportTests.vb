@@ -63,6 +63,19 @@ Public Class ExportTests
                       "C|PO|ST123-4567-VLV-1002||N|E|ST123-4567-PMP-1010|4100|OPS1|||",
                       "M|DI|ST123-4567-PMP-1002-X1|00001000004|N|E|DI|||" & today & "||",
                       "M|DI|ST123-5100-TNK-1001-X1|00001000009|N|E||||" & today & "||"}, lines.OrderBy(Function(l) l))
+
+        ' Again under a culture that writes dates with periods, with an AR name cut at its "_" alone.
+        Table("UPDATE Ref_AttributeRestriction SET [Export Name] = 'AR5_PumpType' WHERE [Export Name] = 'AR5_Pump Type'")
+        Start(Sub()
+                  Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                  window.Export_Final.PerformClick()
+              End Sub)
+        Answer()
+        Finish()
+        rows = Sheet(path, "Export")
+        Dim column = Function(name As String) rows.Skip(1).Select(Function(r) If(rows(0).IndexOf(name) < r.Count, r(rows(0).IndexOf(name)), "")).OrderBy(Function(v) v)
+        Assert.Equal({"", "", "", "CEN", "SUB"}, column("AR5_PumpType"))
+        Assert.Equal({"", "", "", today, today}, column("Disposal_Date"))
     End Sub
 
     ''' <summary>
@@ -95,5 +108,12 @@ Public Class ExportTests
             Finish()
         Next
         Assert.Equal(Saves.Rows.Select(Function(r) r(4)), Column("SELECT Purpose FROM Imported"))
+        ' A name that differs from a save's only in case is that save's table.
+        Start(Sub() options.Import_but.PerformClick())
+        ChooseFile(path)
+        Type("site a")
+        Assert.Contains("already exists", Answer())
+        Finish()
+        Assert.Equal(4, Table("SELECT * FROM [Site A]").Rows.Count)
     End Sub
 End Class

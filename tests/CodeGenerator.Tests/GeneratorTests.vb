@@ -127,9 +127,14 @@ Public Class GeneratorTests
         Finish()
 
         Assert.Equal("SP007-6200", Generate(gen, "SP007", "6200", "PRO"))
+        Record(gen)
+        Generate(gen, "SP007", "6200", "PRO")
+        Start(Sub() gen.Submit_Butt.PerformClick())
+        Assert.Equal("Error, this value has already been entered. Try another.", Answer())
+        Finish()
         Assert.Equal("RES0042-TNK-1002", Generate(gen, "RES0042", "6200", "TNK"))
         Record(gen)
-        Assert.Equal("RES0042", Tags(gen, "ParentPlant").Single())
+        Assert.Equal({"SP007", "RES0042"}, Tags(gen, "ParentPlant"))
     End Sub
 
     ''' <summary>
@@ -188,6 +193,14 @@ Public Class GeneratorTests
         Dim row = gen.Created_Tags.Rows(0)
         Assert.Equal({"ST123-4567-PMP-1002", "Modify", "00001000004", "Treated Water", "ST123-4567", "LOC01"},
                      {row("Plant_No"), row("Purpose"), row("Equipment Number"), row("Desc2"), row("ParentPlant"), row("Location")})
+
+        ' An acronym that names no equipment type takes the type from the tag's equipment group.
+        OnForm(gen, Sub() gen.dt_Equip_Current.Rows.Add(99, "00001000099", 0, "ST123-4567-XYZ-1001", "ST123-4567", "Valve", "Old", "VALVE", "VLV-01", "ST123"))
+        Search(gen, "ST123-4567-XYZ")
+        Start(Sub() gen.Submit_Butt.PerformClick())
+        Answer("Yes")
+        Finish()
+        Assert.Equal("VALVE-GATE", gen.Created_Tags.Rows(1)("Equip Class Type"))
     End Sub
 
     ''' <summary>
@@ -349,6 +362,15 @@ Public Class GeneratorTests
         Dim gen = OpenGenerator("In Service")
         Generate(gen, "ST123", "4567", "PMP")
         Record(gen, 2)
+        ' A save that fails on the way back to the menu keeps the generator and its tags.
+        Start(Sub() gen.Menu_Return.PerformClick())
+        Answer("Yes")
+        Type("")
+        Answer()
+        Assert.Equal("Could not create save, try again", Answer())
+        Finish()
+        Assert.True(OnForm(gen, Function() gen.Visible))
+        Assert.Equal(2, Tags(gen).Count)
         Start(Sub() Click(gen.SaveFileItem))
         Assert.Equal("Do you wish to save your current tags?", Answer("Yes"))
         Type("Pumps 1")
@@ -411,14 +433,21 @@ Public Class GeneratorTests
         Generate(gen, "ST123", "4567", "PMP")
         Record(gen)
         Dim autosaves = Function() Column("SELECT name FROM sqlite_master WHERE name LIKE 'AutoSave_%'")
-        OnForm(gen, Sub() gen.AutoSaveTimer.Interval = 300)
-        Dim until = Date.Now.AddSeconds(20)
-        While autosaves().Count = 0 AndAlso Date.Now < until
-            Threading.Thread.Sleep(100)
-        End While
-        Dim first = autosaves().Single()
-        Threading.Thread.Sleep(1500)
-        OnForm(gen, Sub() gen.AutoSaveTimer.Stop())
+        ' Under a culture whose dates hold periods, which a table name cannot.
+        Dim before = UseCulture(New Globalization.CultureInfo("de-DE"))
+        Dim first As String
+        Try
+            OnForm(gen, Sub() gen.AutoSaveTimer.Interval = 300)
+            Dim until = Date.Now.AddSeconds(20)
+            While autosaves().Count = 0 AndAlso Date.Now < until
+                Threading.Thread.Sleep(100)
+            End While
+            first = autosaves().Single()
+            Threading.Thread.Sleep(1500)
+            OnForm(gen, Sub() gen.AutoSaveTimer.Stop())
+        Finally
+            UseCulture(before)
+        End Try
         Dim newer = autosaves().Single()
         Assert.NotEqual(first, newer)
         Assert.Equal({"ST123-4567-PMP-1010"}, Column("SELECT Plant_No FROM [" & newer & "]"))

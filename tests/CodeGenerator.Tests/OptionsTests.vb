@@ -64,6 +64,32 @@ Public Class OptionsTests
     End Sub
 
     ''' <summary>
+    ''' A delete on a later page rebuilds the list from its first page; Next and Previous then keep
+    ''' to the new list's pages.
+    ''' </summary>
+    <Fact>
+    Public Sub Delete_on_a_later_page()
+        Fresh()
+        Saves.Make("Keep")
+        Table(String.Join("; ", Enumerable.Range(10, 50).Select(Function(i) "CREATE TABLE [Save " & i & "] (ID INTEGER)")))
+        Dim options = OpenOptions()
+        Start(Sub() options.Delete_Save.PerformClick())
+        Dim picker = WaitFor(Of Attribute_Load_Picker)()
+        Dim first = Function() OnForm(picker, Function() FindAll(Of Label)(picker.GB1).First().Text)
+        OnForm(picker, Sub() picker.N_Button.PerformClick())
+        Dim second = first()
+        picker.BeginInvoke(New Action(Sub() Raise(FindAll(Of Label)(picker.GB1).Last(), "OnClick", EventArgs.Empty)))
+        Answer("Yes")
+        Answer()
+        For Each button In {picker.N_Button, picker.P_Button, picker.N_Button, picker.P_Button}
+            OnForm(picker, Sub() button.PerformClick())
+        Next
+        Assert.Equal("Keep", first())
+        OnForm(picker, Sub() picker.N_Button.PerformClick())
+        Assert.Equal(second, first())
+    End Sub
+
+    ''' <summary>
     ''' J16: the save whose tags all stand in ApprovedTags is approved, past a save whose name has a
     ''' space: kept tags join Equip_Existing under their actual numbers, disposed ones leave it, and
     ''' the save is rewritten as &lt;save&gt;_Approved.

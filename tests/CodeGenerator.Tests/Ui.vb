@@ -190,6 +190,20 @@ Public Module Ui
         Press(menu, caption)
     End Sub
 
+    ''' <summary>
+    ''' Sets the culture of the program's thread and returns the one it had. The call carries no
+    ''' execution context, which would take the culture back when it returns.
+    ''' </summary>
+    Public Function UseCulture(culture As Globalization.CultureInfo) As Globalization.CultureInfo
+        Using ExecutionContext.SuppressFlow()
+            Return Run(Function()
+                           Dim before = Thread.CurrentThread.CurrentCulture
+                           Thread.CurrentThread.CurrentCulture = culture
+                           Return before
+                       End Function)
+        End Using
+    End Function
+
     Public Function FindAll(Of T As Control)(parent As Control) As List(Of T)
         Dim found As New List(Of T)
         For Each c As Control In parent.Controls
