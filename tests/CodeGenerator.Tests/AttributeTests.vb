@@ -85,6 +85,39 @@ Public Class AttributeTests
         Assert.Equal({"55", "Positive Displacement", "05/03/2024"}, {saved("Capacity"), saved("AR5 Pump Type"), saved("Install Date")})
         Assert.Equal({"Centrifugal"}, Column("SELECT [AR5 Pump Type] FROM [Site A] WHERE Plant_No = 'ST123-4567-PMP-1002'"))
         Assert.Equal(4, Table("SELECT * FROM [Site A]").Rows.Count)
+
+        ' A save whose rows no longer fit the table fails whole and keeps the saved rows.
+        Table("ALTER TABLE [Site A] ADD COLUMN Extra varchar(255)")
+        Start(Sub() editor.SaveToolStripMenuItem.PerformClick())
+        Answer()
+        Assert.Equal("Data was not saved", Answer())
+        Finish()
+        Assert.Equal(4, Table("SELECT * FROM [Site A]").Rows.Count)
+    End Sub
+
+    ''' <summary>
+    ''' Fields that overflow the box go to a Next Page, which finds its plant with the tree showing
+    ''' descriptions; the next plant starts without the last plant's Next Page.
+    ''' </summary>
+    <Fact>
+    Public Sub Pages_of_fields()
+        Fresh()
+        Saves.Make("Site A")
+        Dim editor = OpenEditor("Site A")
+        Dim nextPage = Function() OnForm(editor, Function() editor.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Name = "Next_Page"))
+        OnForm(editor, Sub()
+                           editor.Attributes.Anchor = AnchorStyles.Top Or AnchorStyles.Left
+                           editor.Attributes.Size = New Size(600, 250)
+                           editor.TreePlant.SelectedNode = Plant(editor, "ST123-4567-PMP-1010")
+                           editor.TreePlant.SelectedNode = Plant(editor, "ST123-4567-VLV-1002")
+                       End Sub)
+        Assert.Null(nextPage())
+        OnForm(editor, Sub()
+                           editor.TreePlant.SelectedNode = Plant(editor, "ST123-4567-PMP-1010")
+                           editor.Tree_TagSwitch.PerformClick()
+                           nextPage().PerformClick()
+                       End Sub)
+        Assert.Equal({"Capacity*:", "Manufacturer:"}, OnForm(editor, Function() FindAll(Of Label)(editor.Attributes).Select(Function(l) l.Text).ToList()))
     End Sub
 
     ''' <summary>
@@ -95,9 +128,14 @@ Public Class AttributeTests
     Public Sub Pick_parent_and_return()
         Fresh()
         Saves.Make("Site A")
+        Table("UPDATE [Site A] SET ParentPlant = '' WHERE Plant_No = 'ST123-4567-VLV-1002'")
         Dim editor = OpenEditor("Site A")
         Dim valve = Plant(editor, "ST123-4567-VLV-1002")
-        OnForm(editor, Sub() editor.TreePlant.SelectedNode = valve)
+        OnForm(editor, Sub()
+                           editor.TreePlant.SelectedNode = valve
+                           Raise(Field(Of TextBox)(editor, "Manufacturer"), "OnLeave", EventArgs.Empty)
+                       End Sub)
+        Assert.Equal("", editor.Attribute_holder.Rows(1)("ParentPlant"))
         Dim pick = Field(Of Button)(editor, "ParentPlant")
         Start(Sub() pick.PerformClick())
         Dim picker = WaitFor(Of Parent_Picker)(Function(p) p.sender_info = "Attribution")
@@ -122,14 +160,19 @@ Public Class AttributeTests
     ''' <summary>
     ''' J11: the table view shows AR columns as look-up cells across the window and greys the
     ''' attributes a type does not use; a parent that neither the save nor the database holds is
-    ''' refused; its edits reach the editor, which saves them.
+    ''' refused, one of the row's own site taken in any sort order; its edits reach the editor,
+    ''' which shows and saves them.
     ''' </summary>
     <Fact>
     Public Sub Table_view()
         Fresh()
         Saves.Make("Site A")
+        Table("INSERT INTO [Site A] (ID, Plant_No, Purpose, ParentPlant) VALUES (5, 'SP007-6200-PMP-1002', 'In Service', '')")
         Dim editor = OpenEditor("Site A")
-        OnForm(editor, Sub() editor.DataView_.PerformClick())
+        OnForm(editor, Sub()
+                           editor.TreePlant.SelectedNode = Plant(editor, "ST123-4567-VLV-1002")
+                           editor.DataView_.PerformClick()
+                       End Sub)
         Dim view = WaitFor(Of DataGridPopUp)()
         Dim grid = view.DataGridView1
         OnForm(view, Sub()
@@ -142,14 +185,14 @@ Public Class AttributeTests
                          grid.Rows(1).Cells("Manufacturer").Value = "Valveco"
                          Assert.True(grid.Width > 2 * view.Ret_Butt.Width, grid.Width & " " & view.Ret_Butt.Width)
                      End Sub)
-        Dim typeParent = Function(typed As String) OnForm(view, Function()
-                                                                    grid.CurrentCell = grid.Rows(1).Cells("ParentPlant")
-                                                                    grid.BeginEdit(True)
-                                                                    grid.EditingControl.Text = typed
-                                                                    Return grid.EditingControl
-                                                                End Function)
+        Dim typeParent = Function(typed As String, row As Integer) OnForm(view, Function()
+                                                                                    grid.CurrentCell = grid.Rows(row).Cells("ParentPlant")
+                                                                                    grid.BeginEdit(True)
+                                                                                    grid.EditingControl.Text = typed
+                                                                                    Return grid.EditingControl
+                                                                                End Function)
         ' A click on another cell leaves the edit before the grid takes its text.
-        Dim editing = typeParent("ST123-9999")
+        Dim editing = typeParent("ST123-9999", 1)
         Start(Sub() Raise(editing, "OnLeave", EventArgs.Empty))
         Assert.Equal("Parent not found", Answer())
         Finish()
@@ -158,10 +201,21 @@ Public Class AttributeTests
                                           Return Convert.ToString(grid.Rows(1).Cells("ParentPlant").Value)
                                       End Function))
         ' Keys that move to another cell end the edit first.
-        typeParent("ST123-4567-PMP-1010")
-        OnForm(view, Sub() grid.CurrentCell = grid.Rows(1).Cells("Location"))
+        typeParent("ST123-4567-PMP-1010", 1)
+        OnForm(view, Sub()
+                         grid.CurrentCell = grid.Rows(1).Cells("Location")
+                         grid.Sort(grid.Columns("Plant_No"), System.ComponentModel.ListSortDirection.Ascending)
+                     End Sub)
+        editing = typeParent("SP007-6200", 0)
+        Start(Sub() Raise(editing, "OnLeave", EventArgs.Empty))
+        Finish()
+        OnForm(view, Sub() grid.EndEdit())
+        Assert.Equal("SP007-6200", editor.Attribute_holder.Rows(4)("ParentPlant"))
+        ' Return redraws the editor's plant, though its tree shows descriptions by then.
+        OnForm(editor, Sub() editor.Tree_TagSwitch.PerformClick())
         Press(view, "Return")
         Assert.Equal("Valveco", editor.Attribute_holder.Rows(1)("Manufacturer"))
+        Assert.Equal("Valveco", OnForm(editor, Function() Field(Of TextBox)(editor, "Manufacturer").Text))
         Start(Sub() editor.SaveToolStripMenuItem.PerformClick())
         Answer()
         Finish()
