@@ -207,7 +207,7 @@ Public Class TagForm
         Dim fields() As String = Tagback.Split("-")
         If fields.Count > 3 Then
             cmbProcess.SelectedValue = fields(1)
-            cmbProcess.Text = cmbProcess.SelectedText
+            cmbProcess.Text = cmbProcess.GetItemText(cmbProcess.SelectedItem)
             cmbEquip.SelectedValue = fields(2)
             cmbEquip.Text = cmbEquip.GetItemText(cmbEquip.SelectedItem)
             txtSeq.Text = fields(3)
