@@ -630,7 +630,7 @@ Bad_file:
     ''' through Bracket_Name, which throws on brackets. A table that cannot be created, such as
     ''' one whose name is taken, is reported and False returned with nothing written.
     ''' </summary>
-    Private Function Load_save(ByVal dt As DataTable, ByVal str As String, ByVal dbCon As String)
+    Private Function Load_save(ByVal dt As DataTable, ByVal str As String, ByVal dbCon As String) As Boolean
         'This can be placed back into the search so that it creates a new
         'table in the database, that is a loaded save for future searches
 
