@@ -624,6 +624,12 @@ Public Class Generator
 
     End Sub
     ''' <summary>
+    ''' One more than the highest ID in Created_Tags, so a removed row frees no ID in use.
+    ''' </summary>
+    Private Function Next_ID() As Integer
+        Return Created_Tags.AsEnumerable().Select(Function(r) Val(r("ID").ToString)).DefaultIfEmpty().Max() + 1
+    End Function
+    ''' <summary>
     ''' Collects the given rows, and through Parent_Plant_No all their descendants, into childTbl.
     ''' Each plant number is kept only once.
     ''' </summary>
@@ -746,8 +752,7 @@ Public Class Generator
 
             Record_toTree(Pur_CB.Text, Existing_String, Desc1, Desc2)
 
-            ' The ID is one more than the highest ID in Created_Tags, so a removed row frees none.
-            Dim NumberID As Integer = Created_Tags.AsEnumerable().Select(Function(r) Val(r("ID").ToString)).DefaultIfEmpty().Max() + 1
+            Dim NumberID As Integer = Next_ID()
             Dim Stalk As DataRow = Created_Tags.NewRow()
 
             For Each c As DataColumn In Created_Tags.Columns
@@ -823,7 +828,7 @@ Public Class Generator
                     Record_toTree("Dispose", PP, DE1, DE2)
 
                     'Adds the correct information to the created Tags Table for use later in Generating Tags in a Sheet
-                    Dim ID As Integer = Created_Tags.AsEnumerable().Select(Function(r) Val(r("ID").ToString)).DefaultIfEmpty().Max() + 1
+                    Dim ID As Integer = Next_ID()
                     Dim Steward As DataRow = Created_Tags.NewRow()
                     For Each y As DataColumn In Created_Tags.Columns
                         If y.ColumnName = "Equipment Number" Then
@@ -923,7 +928,7 @@ Public Class Generator
                     'Adds record to the 'tree'
                     Record_toTree(Pur_CB.Text, Code, Desc_1, Desc_2)
 
-                    Dim ID As Integer = Created_Tags.AsEnumerable().Select(Function(r) Val(r("ID").ToString)).DefaultIfEmpty().Max() + 1
+                    Dim ID As Integer = Next_ID()
                     Dim Stalk As DataRow = Created_Tags.NewRow()
                     For Each c As DataColumn In Created_Tags.Columns
 
