@@ -248,7 +248,7 @@ Public Class AttributeGrabber
     End Sub
     Protected Overrides Sub WndProc(ByRef m As Windows.Forms.Message)
         Try
-            If m.Msg = WM_NCLBUTTONBLCLK Then
+            If m.Msg = WM_NCLBUTTONDBLCLK Then
                 Attr_resizing()
             End If
             MyBase.WndProc(m)
@@ -277,7 +277,7 @@ Public Class AttributeGrabber
     ''' &amp;HA3 is the Windows message for a double-click in the non-client area, such as the title
     ''' bar.
     ''' </summary>
-    Public Const WM_NCLBUTTONBLCLK As Integer = &HA3
+    Public Const WM_NCLBUTTONDBLCLK As Integer = &HA3
 
     Private Sub Alpha_only(ByVal sender As Object, ByVal e As Windows.Forms.KeyPressEventArgs)
         ' Code 8 is Backspace, which always passes. Any other key not in the list is dropped by

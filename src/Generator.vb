@@ -283,14 +283,14 @@ Public Class Generator
 
     End Sub
     'Form ID for resizing
-    Public Const WM_NCLBUTTONBLCLK As Int32 = &HA3
+    Public Const WM_NCLBUTTONDBLCLK As Int32 = &HA3
     ''' <summary>
     ''' &amp;HA3 is WM_NCLBUTTONDBLCLK, a double-click on the non-client area such as the title bar.
     ''' The layout is recomputed before default handling runs, and any exception here is discarded.
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As Message)
         Try
-            If m.Msg = WM_NCLBUTTONBLCLK Then
+            If m.Msg = WM_NCLBUTTONDBLCLK Then
                 Gen_resizing()
             End If
             MyBase.WndProc(m)
