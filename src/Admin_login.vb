@@ -17,7 +17,7 @@ Public Class Admin_login
         Dim CorrectPass As String = My.Settings.AdminPasswordHash
         Dim Filter As String = "abcdefghijklmnopqrstuvwxyz1234567890!"
         ' On an empty box, reset and stop, since Strings.Left with length -1 throws.
-        If Asc(e.KeyChar) = 8 Then 'Backspace
+        If Asc(e.KeyChar) = Keys.Back Then
             If Len(Pass_txtbox.Text) < 1 Then
                 pass = ""
                 show_string = ""
@@ -31,7 +31,7 @@ Public Class Admin_login
             txt.SelectionStart = txt.Text.Length
             e.Handled = True
         End If
-        If Not Asc(e.KeyChar) = 8 And Not Asc(e.KeyChar) = 13 Then 'Exclude Backspace & Return
+        If Not Asc(e.KeyChar) = Keys.Back And Not Asc(e.KeyChar) = Keys.Enter Then
             ' Only the test is lowercased, so uppercase keys pass and keep their case in pass.
             If Not Filter.Contains(e.KeyChar.ToString.ToLower) Then
                 e.KeyChar = Chr(0)

@@ -280,9 +280,9 @@ Public Class AttributeGrabber
     Public Const WM_NCLBUTTONDBLCLK As Integer = &HA3
 
     Private Sub Alpha_only(ByVal sender As Object, ByVal e As Windows.Forms.KeyPressEventArgs)
-        ' Code 8 is Backspace, which always passes. Any other key not in the list is dropped by
-        ' clearing KeyChar and setting Handled. Letters are compared in lower case.
-        If Not Asc(e.KeyChar) = 8 Then
+        ' Backspace always passes. Any other key not in the list is dropped by clearing KeyChar and
+        ' setting Handled. Letters are compared in lower case.
+        If Not Asc(e.KeyChar) = Keys.Back Then
             Dim allowed As String = "abcdefghijklmnopqrstuvwxyz "
             If Not allowed.Contains(e.KeyChar.ToString.ToLower) Then
                 e.KeyChar = Nothing
@@ -291,7 +291,7 @@ Public Class AttributeGrabber
         End If
     End Sub
     Private Sub Num_only(ByVal sender As Object, ByVal e As Windows.Forms.KeyPressEventArgs)
-        If Not Asc(e.KeyChar) = 8 Then
+        If Not Asc(e.KeyChar) = Keys.Back Then
             ' Digits plus ". : /" and space, so dates and times can be typed.
             Dim allowed As String = "0123456789.: /"
             If Not allowed.Contains(e.KeyChar.ToString()) Then
@@ -301,7 +301,7 @@ Public Class AttributeGrabber
         End If
     End Sub
     Private Sub AlphaNumeric(ByVal sender As Object, ByVal e As Windows.Forms.KeyPressEventArgs)
-        If Not Asc(e.KeyChar) = 8 Then
+        If Not Asc(e.KeyChar) = Keys.Back Then
             Dim allowed As String = "abcdefghijklmnopqrstuvwxyz0123456789-. "
             If Not allowed.Contains(e.KeyChar.ToString().ToLower) Then
                 e.KeyChar = Nothing
@@ -456,8 +456,7 @@ Public Class AttributeGrabber
         Catch ex As Exception
         End Try
         If ChangesMade = True Then
-            ' 6 is the Yes result.
-            If (MsgBox("Do you wish to save changes?", MsgBoxStyle.YesNo)) = 6 Then
+            If (MsgBox("Do you wish to save changes?", MsgBoxStyle.YesNo)) = MsgBoxResult.Yes Then
                 SaveToolStripMenuItem.PerformClick()
             Else
                 MsgBox("Changes not saved.")

@@ -241,8 +241,8 @@ Gotoit:
     End Sub
 
     Private Sub Alpha_only(sender As Object, e As KeyPressEventArgs)
-        ' Code 8 is backspace, always allowed.
-        If Asc(e.KeyChar) <> 8 Then
+        ' Backspace is always allowed.
+        If Asc(e.KeyChar) <> Keys.Back Then
             Dim accepted_digits As String = "abcdefghijklmnopqrstuvwxyz "
             If accepted_digits.Contains(e.KeyChar.ToString.ToLower) = False Then
                 ' A zero char with Handled set drops the key.
@@ -253,7 +253,7 @@ Gotoit:
     End Sub
 
     Private Sub Num_only(sender As Object, e As KeyPressEventArgs)
-        If Asc(e.KeyChar) <> 8 Then
+        If Asc(e.KeyChar) <> Keys.Back Then
             Dim accepted_digits As String = "0123456789.: "
             If accepted_digits.Contains(e.KeyChar.ToString) = False Then
                 e.KeyChar = ChrW(0)
@@ -263,7 +263,7 @@ Gotoit:
     End Sub
 
     Private Sub AlphaNumeric(sender As Object, e As KeyPressEventArgs)
-        If Asc(e.KeyChar) <> 8 Then
+        If Asc(e.KeyChar) <> Keys.Back Then
             Dim accepted_digits As String = "abcdefghijklmnopqrstuvwxyz0123456789-. "
             If accepted_digits.Contains(e.KeyChar.ToString.ToLower) = False Then
                 e.KeyChar = ChrW(0)
