@@ -11,7 +11,7 @@ Public Class Admin_login
         Close()
     End Sub
 
-    Private Sub Pass_txtbox_TextChanged(sender As Object, e As KeyPressEventArgs) Handles Pass_txtbox.KeyPress
+    Private Sub Pass_txtbox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Pass_txtbox.KeyPress
         Dim txt As TextBox = CType(sender, TextBox)
         ' The setting holds the SHA-256 of the password, so the password itself is in no file.
         Dim CorrectPass As String = My.Settings.AdminPasswordHash

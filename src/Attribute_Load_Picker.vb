@@ -14,7 +14,7 @@ Public Class Attribute_Load_Picker
     ''' </summary>
     Public Shared Sender_ As String
     Public Shared Possibilities As System.Data.EnumerableRowCollection(Of DataRow)
-    Private Sub AttributeGrabber_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub Attribute_Load_Picker_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.BackColor = Color.FromArgb(93, 151, 50)
         Dim data_tb As DataTable = Find_Saves()
 

@@ -1416,7 +1416,7 @@ Public Class Generator
                 ' and must not use them again.
                 ClearTables()
                 Menu.Show()
-                ' Suppresses the exit prompt in Closing_butt for this close made by code.
+                ' Suppresses the exit prompt in Generator_FormClosing for this close made by code.
                 display_exit_message = False
                 Me.Close()
 
@@ -1792,7 +1792,7 @@ ResumeRemover:
 
     End Sub
 
-    Private Sub Site_CB_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Site_CB.Leave
+    Private Sub Site_CB_Leave(sender As Object, e As EventArgs) Handles Site_CB.Leave
 
         Try
             Site_ = CType(Site_CB.SelectedValue, String)
@@ -1811,7 +1811,7 @@ ResumeRemover:
         End Try
     End Sub
 
-    Private Sub Equip_CB_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Equip_CB.Leave
+    Private Sub Equip_CB_Leave(sender As Object, e As EventArgs) Handles Equip_CB.Leave
 
         Try
             Equip_Acr = CType(Equip_CB.SelectedValue, String)
@@ -1827,7 +1827,7 @@ ResumeRemover:
 
         End Try
     End Sub
-    Private Sub Pro_CB_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Pro_CB.Leave
+    Private Sub Pro_CB_Leave(sender As Object, e As EventArgs) Handles Pro_CB.Leave
 
         Try
             Process_Code = CType(Pro_CB.SelectedValue, String)
@@ -2056,7 +2056,7 @@ ResumeRemover:
 
         End Try
     End Sub
-    Private Sub Closing_butt(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Generator_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Only closes started by the user are prompted. Code paths that close the form set
         ' display_exit_message to False first.
         If display_exit_message = True Then
