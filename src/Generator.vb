@@ -435,30 +435,30 @@ Public Class Generator
     ''' </summary>
     Public Sub Num_Button_Click(sender As Object, e As EventArgs)
         Dim Pro_1 As String
-        Dim sul As String
+        Dim SiteCode As String
         Dim Combo As String
 
         Try
-            sul = Site_CB.SelectedValue
+            SiteCode = Site_CB.SelectedValue
             Pro_1 = Pro_CB.SelectedValue
             Combo = Equip_CB.SelectedValue
             ' A missing selection leaves its value Nothing, and the general catch reports it.
-            If sul Is Nothing Or Pro_1 Is Nothing Or Combo Is Nothing Then Throw New ArgumentNullException
+            If SiteCode Is Nothing Or Pro_1 Is Nothing Or Combo Is Nothing Then Throw New ArgumentNullException
 
             ' PRO tags are site plus process, with no sequence number.
             If Combo = "PRO" Then
-                Dim combined As String = sul & "-" & Pro_1
+                Dim combined As String = SiteCode & "-" & Pro_1
                 E9TagLbl.Text = combined
                 E9TagLbl.Tag = E9TagLbl.Text
             Else
                 ' A site code longer than five characters leaves the process out of the tag.
-                If sul.Length > 5 Then
-                    Dim combined As String = sul & "-" & Combo
+                If SiteCode.Length > 5 Then
+                    Dim combined As String = SiteCode & "-" & Combo
                     E9TagLbl.Text = combined
                     Me.Cursor = Cursors.WaitCursor
                     Sequence(combined)
                 Else
-                    Dim combined As String = sul & "-" & Pro_1 & "-" & Combo
+                    Dim combined As String = SiteCode & "-" & Pro_1 & "-" & Combo
                     E9TagLbl.Text = combined
                     Me.Cursor = Cursors.WaitCursor
                     Sequence(combined)
@@ -723,8 +723,7 @@ Public Class Generator
 
             End Try
 
-            Dim tb As New DataTable()
-            tb = dt_Equip_Current.Clone
+            Dim childTbl As DataTable = dt_Equip_Current.Clone
             Dim Disposeck As Boolean = False
             If Pur_CB.Text = "Dispose" Then
                 ' The Like pattern matches any Parent_Plant_No that contains the plant number, not
@@ -736,14 +735,14 @@ Public Class Generator
                     Dim decis As MsgBoxResult = MsgBox(message, MsgBoxStyle.YesNo, "Disposing Equipment")
                     If decis = MsgBoxResult.Yes Then
                         Disposeck = True
-                        ChildrenCollector(children, tb)
+                        ChildrenCollector(children, childTbl)
                     End If
                 End If
                 ' The row is copied into Delete_table before it leaves the working list, so
                 ' deleting this Dispose entry later can put it back.
-                Dim StalkerVals As DataRow() = dt_Equip_Current.Select("Plant_No= '" & Existing_String & "'")
-                Delete_table.ImportRow(StalkerVals(0))
-                dt_Equip_Current.Rows.Remove(StalkerVals(0))
+                Dim DisposedRows As DataRow() = dt_Equip_Current.Select("Plant_No= '" & Existing_String & "'")
+                Delete_table.ImportRow(DisposedRows(0))
+                dt_Equip_Current.Rows.Remove(DisposedRows(0))
             End If
 
             'Adds record to the 'tree'
@@ -753,71 +752,71 @@ Public Class Generator
             Record_toTree(Pur_CB.Text, Existing_String, Desc1, Desc2)
 
             Dim NumberID As Integer = Next_ID()
-            Dim Stalk As DataRow = Created_Tags.NewRow()
+            Dim TagRow As DataRow = Created_Tags.NewRow()
 
             For Each c As DataColumn In Created_Tags.Columns
 
                 If c.ColumnName = "Equipment Number" Then
-                    Stalk(c) = Equip_No
+                    TagRow(c) = Equip_No
 
                 ElseIf c.ColumnName = "ID" Then
-                    Stalk(c) = NumberID
+                    TagRow(c) = NumberID
                 ElseIf c.ColumnName = "Plant_No" Then
-                    Stalk(c) = Existing_String
+                    TagRow(c) = Existing_String
                 ElseIf c.ColumnName = "Desc1" Then
-                    Stalk(c) = Desc1
+                    TagRow(c) = Desc1
                 ElseIf c.ColumnName = "Desc2" Then
-                    Stalk(c) = Desc2
+                    TagRow(c) = Desc2
 
                 ElseIf c.ColumnName = "Purpose" Then
-                    Stalk(c) = Pur_CB.Text
+                    TagRow(c) = Pur_CB.Text
                 End If
 
                 ' Disposed records carry only identity and descriptions. Class, type, parent,
                 ' location and site are filled only for other purposes.
                 If Pur_CB.Text <> "Dispose" Then
                     If c.ColumnName = "Equip_Class" Then
-                        Stalk(c) = PurArr(0)("Equip_Class").ToString
+                        TagRow(c) = PurArr(0)("Equip_Class").ToString
                     ElseIf c.ColumnName = "Equip Type" Then
-                        Stalk(c) = PurArr(0)("Equip_Type").ToString
+                        TagRow(c) = PurArr(0)("Equip_Type").ToString
                     ElseIf c.ColumnName = "Equip Class Type" Then
-                        Stalk(c) = PurArr(0)("Equip_Class_Type").ToString
+                        TagRow(c) = PurArr(0)("Equip_Class_Type").ToString
                     ElseIf c.ColumnName = "ParentPlant" Then
-                        Stalk(c) = existing_par
+                        TagRow(c) = existing_par
                     ElseIf c.ColumnName = "EGI" Then
-                        Stalk(c) = PurArr(0)("EGI").ToString
+                        TagRow(c) = PurArr(0)("EGI").ToString
                     ElseIf c.ColumnName = "Location" Then
                         ' Location comes from the site of the existing record, looked up in
                         ' Site_Table.
-                        Dim serachVals As DataRow() = dt_Equip_Current.Select("Plant_No= '" & Existing_String & "'")
-                        Dim Filtered_sites As DataRow() = dt_Sites.Select("Site_code = '" & serachVals(0)("Site").ToString & "'")
-                        Stalk(c) = Filtered_sites(0)("Location_Code")
+                        Dim searchVals As DataRow() = dt_Equip_Current.Select("Plant_No= '" & Existing_String & "'")
+                        Dim Filtered_sites As DataRow() = dt_Sites.Select("Site_code = '" & searchVals(0)("Site").ToString & "'")
+                        TagRow(c) = Filtered_sites(0)("Location_Code")
                     ElseIf c.ColumnName = "Equipment Site" Then
                         ' For "ST" tags longer than 10 characters, characters 4–5 and 7–8 are
                         ' joined after "S", so "ST123-4567-X" gives "S2345". Shorter "ST" tags use
                         ' only characters 4–5.
                         If Strings.Left(Existing_String, 2) = "ST" Then
                             If Len(Existing_String) > 10 Then
-                                Stalk(c) = "S" & Strings.Right(Strings.Left(Existing_String, 5), 2) & Strings.Left(Strings.Right(Strings.Left(Existing_String, 10), 4), 2)
+                                TagRow(c) = "S" & Strings.Right(Strings.Left(Existing_String, 5), 2) & Strings.Left(Strings.Right(Strings.Left(Existing_String, 10), 4), 2)
                             Else
-                                Stalk(c) = "S" & Strings.Right(Strings.Left(Existing_String, 5), 2)
+                                TagRow(c) = "S" & Strings.Right(Strings.Left(Existing_String, 5), 2)
                             End If
                         ElseIf Strings.Left(Existing_String, 2) = "SP" Then
                             ' For "SP" tags, characters 3–5 are read as a number to drop leading
                             ' zeros. Str adds a leading space for positive numbers, which Trim
                             ' removes, so "SP007" gives "SP7".
-                            Stalk(c) = "SP" & Trim(Str(Int(Strings.Right(Strings.Left(Existing_String, 5), 3))))
+                            TagRow(c) = "SP" & Trim(Str(Int(Strings.Right(Strings.Left(Existing_String, 5), 3))))
                         End If
                     End If
                 End If
 
             Next
 
-            Created_Tags.Rows.Add(Stalk)
+            Created_Tags.Rows.Add(TagRow)
             ' Children gathered by ChildrenCollector are each moved to Delete_table and recorded
             ' as their own Dispose row.
-            If tb.Rows.Count > 0 And Disposeck = True Then
-                For Each row As DataRow In tb.Rows
+            If childTbl.Rows.Count > 0 And Disposeck = True Then
+                For Each row As DataRow In childTbl.Rows
                     'Set up Current Equipment records for next use
                     Dim searchVals As DataRow() = dt_Equip_Current.Select("Plant_No= '" & row("Plant_No").ToString & "'")
                     Delete_table.ImportRow(searchVals(0))
@@ -829,24 +828,24 @@ Public Class Generator
 
                     'Adds the correct information to the created Tags Table for use later in Generating Tags in a Sheet
                     Dim ID As Integer = Next_ID()
-                    Dim Steward As DataRow = Created_Tags.NewRow()
+                    Dim ChildRow As DataRow = Created_Tags.NewRow()
                     For Each y As DataColumn In Created_Tags.Columns
                         If y.ColumnName = "Equipment Number" Then
-                            Steward(y) = row("Equip_No").ToString
+                            ChildRow(y) = row("Equip_No").ToString
                         ElseIf y.ColumnName = "ID" Then
-                            Steward(y) = ID
+                            ChildRow(y) = ID
                         ElseIf y.ColumnName = "Plant_No" Then
-                            Steward(y) = PP
+                            ChildRow(y) = PP
                         ElseIf y.ColumnName = "Desc1" Then
-                            Steward(y) = DE1
+                            ChildRow(y) = DE1
                         ElseIf y.ColumnName = "Desc2" Then
-                            Steward(y) = DE2
+                            ChildRow(y) = DE2
                         ElseIf y.ColumnName = "Purpose" Then
-                            Steward(y) = "Dispose"
+                            ChildRow(y) = "Dispose"
                         End If
 
                     Next
-                    Created_Tags.Rows.Add(Steward)
+                    Created_Tags.Rows.Add(ChildRow)
                 Next
             End If
             ' Drops the four-character train and sequence suffix so the next search starts from
@@ -929,32 +928,32 @@ Public Class Generator
                     Record_toTree(Pur_CB.Text, Code, Desc_1, Desc_2)
 
                     Dim ID As Integer = Next_ID()
-                    Dim Stalk As DataRow = Created_Tags.NewRow()
+                    Dim TagRow As DataRow = Created_Tags.NewRow()
                     For Each c As DataColumn In Created_Tags.Columns
 
                         If c.ColumnName = "ID" Then
-                            Stalk(c) = ID
+                            TagRow(c) = ID
                         ElseIf c.ColumnName = "Plant_No" Then
-                            Stalk(c) = Code
+                            TagRow(c) = Code
                         ElseIf c.ColumnName = "Equip_Class" Then
-                            Stalk(c) = myresults(0)("Equip_Class").ToString
+                            TagRow(c) = myresults(0)("Equip_Class").ToString
                         ElseIf c.ColumnName = "Equip Type" Then
-                            Stalk(c) = myresults(0)("Equip_Type").ToString
+                            TagRow(c) = myresults(0)("Equip_Type").ToString
                         ElseIf c.ColumnName = "Equip Class Type" Then
-                            Stalk(c) = myresults(0)("Equip_Class_Type").ToString
+                            TagRow(c) = myresults(0)("Equip_Class_Type").ToString
                         ElseIf c.ColumnName = "EGI" Then
-                            Stalk(c) = myresults(0)("EGI").ToString
+                            TagRow(c) = myresults(0)("EGI").ToString
                         ElseIf c.ColumnName = "ParentPlant" Then
-                            Stalk(c) = Parent
+                            TagRow(c) = Parent
                         ElseIf c.ColumnName = "Equipment Site" Then
                             If Strings.Left(Code, 2) = "ST" Then
                                 If Len(Code) > 10 Then
-                                    Stalk(c) = "S" & Strings.Right(Strings.Left(Code, 5), 2) & Strings.Left(Strings.Right(Strings.Left(Code, 10), 4), 2)
+                                    TagRow(c) = "S" & Strings.Right(Strings.Left(Code, 5), 2) & Strings.Left(Strings.Right(Strings.Left(Code, 10), 4), 2)
                                 Else
-                                    Stalk(c) = "S" & Strings.Right(Strings.Left(Code, 5), 2)
+                                    TagRow(c) = "S" & Strings.Right(Strings.Left(Code, 5), 2)
                                 End If
                             ElseIf Strings.Left(Code, 2) = "SP" Then
-                                Stalk(c) = "SP" & Trim(Str(Int(Strings.Right(Strings.Left(Code, 5), 3))))
+                                TagRow(c) = "SP" & Trim(Str(Int(Strings.Right(Strings.Left(Code, 5), 3))))
 
                             End If
                             'Code asks for the site code 
@@ -962,15 +961,15 @@ Public Class Generator
                             ' The first part of the tag is the site code used for the location
                             ' lookup.
                             Dim searchVals As DataRow() = dt_Sites.Select("Site_code = '" & tokens(0) & "'")
-                            Stalk(c) = searchVals(0)("Location_Code")
+                            TagRow(c) = searchVals(0)("Location_Code")
 
                         ElseIf c.ColumnName = "Desc1" Then
-                            Stalk(c) = Desc_1
+                            TagRow(c) = Desc_1
                         ElseIf c.ColumnName = "Desc2" Then
-                            Stalk(c) = Desc_2
+                            TagRow(c) = Desc_2
 
                         ElseIf c.ColumnName = "Purpose" Then
-                            Stalk(c) = Pur_CB.Text
+                            TagRow(c) = Pur_CB.Text
                         End If
                     Next
 
@@ -978,7 +977,7 @@ Public Class Generator
                     ' Equip_Existing. Adding the tag here is what lets the Num_Button.PerformClick
                     ' below see it and hand out the next sequence number on the following pass.
                     dt_Equip_Current.Rows.Add(dt_Equip_Current.Rows.Count + 1, "", 0, Code) 'Adds the records used in a temportary table for future tagging
-                    Created_Tags.Rows.Add(Stalk)
+                    Created_Tags.Rows.Add(TagRow)
                     ' Regenerates E9TagLbl for the next pass. With Quantity 3 and a highest
                     ' existing sequence of 017 on train 2, the loop records -2018, -2019 and
                     ' -2020.
@@ -1003,8 +1002,8 @@ Public Class Generator
                     ' its four-character suffix cut off.
                     E9TagLbl.Text = Strings.Left(E9TagLbl.Tag, Len(Code) - 4) & proposal
                     Code = E9TagLbl.Text
-                    Dim stalker As DataRow() = dt_Equip_Current.Select("Plant_No = '" & Code & "'")
-                    If stalker.Count = 0 Then
+                    Dim TakenRows As DataRow() = dt_Equip_Current.Select("Plant_No = '" & Code & "'")
+                    If TakenRows.Count = 0 Then
                         MsgBox("Value is allowed, adding record")
                         ' Unchecking first sends the re-entered Submit click into the normal
                         ' recording branch with a quantity of one.
@@ -1170,9 +1169,9 @@ Public Class Generator
             ElseIf purpose = "Dispose" Then
                 ' A Dispose row's plant number is expected in the mirror copy. It is moved to
                 ' Delete_table exactly as when it was first recorded.
-                Dim stalkerVals As DataRow() = dt_Equip_Current.Select("Plant_No= '" & equip & "'")
-                Delete_table.ImportRow(stalkerVals(0))
-                dt_Equip_Current.Rows.Remove(stalkerVals(0))
+                Dim disposedRows As DataRow() = dt_Equip_Current.Select("Plant_No= '" & equip & "'")
+                Delete_table.ImportRow(disposedRows(0))
+                dt_Equip_Current.Rows.Remove(disposedRows(0))
                 Record_toTree(purpose, equip, desc1, desc2)
             Else
                 Record_toTree(purpose, equip, desc1, desc2)
@@ -1706,7 +1705,7 @@ ResumeRemover:
 
         If Not Search_Textbox Is Nothing Then
             Dim Sval As String
-            Dim feild As String
+            Dim search_field As String
 
             ' Entries must be longer than six characters. Entries longer than 20 fall back to the
             ' label text.
@@ -1722,7 +1721,7 @@ ResumeRemover:
                 Sval = Search_Textbox.Text
 
             End If
-            feild = Nothing
+            search_field = Nothing
 
             'Numeric entries are searched as equipment numbers, others as plant numbers
             Dim place As Integer = 0
@@ -1737,16 +1736,16 @@ ResumeRemover:
                 Else
                     Sval = "0000" & Sval
                 End If
-                feild = "Equip_No"
+                search_field = "Equip_No"
 
             Catch ex As Exception
 
-                feild = "Plant_No"
+                search_field = "Plant_No"
             End Try
 
             ' Prefix match on the chosen field.
             Dim _Exist_Search As IEnumerable(Of DataRow) = dt_Equip_Current.AsEnumerable() _
-            .Where(Function(row) row.Field(Of String)(feild) Like Sval & "*")
+            .Where(Function(row) row.Field(Of String)(search_field) Like Sval & "*")
 
             Try
 
@@ -1855,12 +1854,12 @@ ResumeRemover:
                 RemoveHandler CB.TextChanged, AddressOf CB_typing
                 CB.DroppedDown = True
 
-                Dim TyC As String = String.Format("{0}", CB.Text)
+                Dim Typed_text As String = CB.Text
                 Dim Filtd_Rows As DataRow() = Nothing
 
                 If CB.Name = Pro_CB.Name Then
                     Cons_data = dt_Processes.Clone
-                    Filtd_Rows = dt_Processes.Select(String.Format("Process_Desc LIKE '*{0}*'", TyC))
+                    Filtd_Rows = dt_Processes.Select(String.Format("Process_Desc LIKE '*{0}*'", Typed_text))
                     'Additional step for filtering out non-relevant Tier 2 processes via the reference tier table
                     If Site_CB.Text Like "*-*" Then
 
@@ -1891,7 +1890,7 @@ ResumeRemover:
 
                 ElseIf CB.Name = Equip_CB.Name Then
                     Cons_data = dt_Equip_Types.Clone
-                    Filtd_Rows = dt_Equip_Types.Select(String.Format("Equip_Desc LIKE '*{0}*'", TyC))
+                    Filtd_Rows = dt_Equip_Types.Select(String.Format("Equip_Desc LIKE '*{0}*'", Typed_text))
                     For Each row As DataRow In Filtd_Rows
                         Cons_data.ImportRow(row)
                     Next
@@ -1901,7 +1900,7 @@ ResumeRemover:
 
                 ElseIf CB.Name = Site_CB.Name Then
                     Cons_data = dt_Sites.Clone
-                    Filtd_Rows = dt_Sites.Select(String.Format("Site_Desc LIKE '*{0}*'", TyC))
+                    Filtd_Rows = dt_Sites.Select(String.Format("Site_Desc LIKE '*{0}*'", Typed_text))
                     For Each row As DataRow In Filtd_Rows
                         Cons_data.ImportRow(row)
                     Next
@@ -1914,7 +1913,7 @@ ResumeRemover:
                 ' text is put back and the caret moved to its end.
                 CB.DataSource = Cons_data
                 CB.SelectedIndex = -1
-                CB.Text = TyC
+                CB.Text = Typed_text
 
                 CB.SelectionStart = CB.Text.Length
                 Me.Cursor = Cursors.Default
