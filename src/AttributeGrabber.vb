@@ -382,13 +382,12 @@ Public Class AttributeGrabber
                         ' whose ACR equals the code. With no such row the indexing fails, and the
                         ' plant is left out with a message.
                         Dim Dt_row = DT_Attributes.AsEnumerable.Where(Function(row) row.Field(Of String)("ACR") = New_Node.Tag)
-                        New_Node.Text = (Dt_row(0)).Item(1)
+                        New_Node.Text = Dt_row(0).Item(1)
                         TreePlant.Nodes.Add(New_Node) 'makes new parent node
                         New_Node = New TreeNode 'makes new child node
                         New_Node.Tag = Desc1 & ", " & Desc2
                         New_Node.Text = _PlantNo
-                        Dim New_Node2 As TreeNode = New_Node
-                        TreePlant.Nodes(TreePlant.Nodes.Count - 1).Nodes.Add(New_Node2)
+                        TreePlant.Nodes(TreePlant.Nodes.Count - 1).Nodes.Add(New_Node)
                     End If
                 Else
                     Exit Try
@@ -401,8 +400,7 @@ Public Class AttributeGrabber
         Next
         TreePlant.ExpandAll()
     End Sub
-    Private Function Retrieve(ByVal txt As String)
-        Dim save_pulled As String = txt
+    Private Function Retrieve(ByVal save_pulled As String)
         Dim _Query As String
         Dim _checker As New DataTable
         Attribute_holder.Clear()
@@ -468,27 +466,25 @@ Public Class AttributeGrabber
     End Sub
     Private Function Site_Finder(ByVal Plant_no As String)
         Dim Site_query As String = "SELECT Site FROM Equip_Existing WHERE Plant_No = ?"
-        Dim Sender As New DataTable
+        Dim Sites As New DataTable
         Dim Adapter As OleDbDataAdapter
         Dim _1stStr As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;"
         Dim _path As String = Primary_Database
         Dim _2ndStr As String = "Data Source =" & _path
-        Dim Olec_Connection As New OleDbConnection(_1stStr & _2ndStr)
-        Using Olec_Connect As OleDbConnection = Olec_Connection
+        Using Olec_Connect As New OleDbConnection(_1stStr & _2ndStr)
             Try
                 Olec_Connect.Open()
                 Adapter = New OleDbDataAdapter(Site_query, Olec_Connect)
                 ' OLE DB binds by position, so the name here is only a label.
                 Adapter.SelectCommand.Parameters.AddWithValue("@Plant_No", Plant_no)
-                Adapter.Fill(Sender)
+                Adapter.Fill(Sites)
                 Olec_Connect.Close()
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Olec_Connect.Close()
             End Try
         End Using
-        Dim _Site As String = Sender(0)(0).ToString
-        Return _Site
+        Return Sites(0)(0).ToString
     End Function
     Private Sub TreePlant_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreePlant.AfterSelect
         ' Nodes at any level that carry the previous selection's text are turned back to white.
@@ -593,12 +589,10 @@ Public Class AttributeGrabber
             Switch.Height = DataView_.Height
             Switch.BackColor = SystemColors.ControlLight
             Switch.Location = New Point(Attributes.Location.X + Attributes.Width - Switch.Width, DataView_.Location.Y)
-            Dim Tmpbtn = Switch
-            Dim Tmplogo = Logo
-            Tmplogo.Visible = False
-            AddHandler Tmpbtn.Click, AddressOf Page_button
+            Logo.Visible = False
+            AddHandler Switch.Click, AddressOf Page_button
             NP_StartAttribute = i
-            Me.Controls.Add(Tmpbtn)
+            Me.Controls.Add(Switch)
             AutoSize = True
 
 
@@ -634,13 +628,12 @@ Public Class AttributeGrabber
                     Pick_but.Width = Attr_Width
                     Pick_but.Height = Attr_Height
                     Pick_but.Tag = "ParentPlant"
-                    Dim Tmp_picker = Pick_but
                     If text_ <> "" Then
-                        Tmp_picker.Text = text_
+                        Pick_but.Text = text_
                     End If
                     Attribute_Label.Text = "Parent Plant No" & _end
-                    AddHandler Tmp_picker.Click, Sub() Parent_pick()
-                    Attributes.Controls.Add(Tmp_picker)
+                    AddHandler Pick_but.Click, Sub() Parent_pick()
+                    Attributes.Controls.Add(Pick_but)
                 ElseIf DT_Attributes.Columns.Item(i).ToString Like "AR*" Then
                     Dim ar_views As New ComboBox
                     ar_views.Location = New Point(Posx, Posy + Posy_step / 4 * 1.1)
@@ -651,7 +644,6 @@ Public Class AttributeGrabber
                     ar_views.Font = New Font("Microsoft Sans Serif", fontsz_normal, FontStyle.Bold)
                     ar_views.Tag = DT_Attributes.Columns.Item(i).ColumnName
                     ar_views.DropDownWidth = Attr_Width * 2.2
-                    Dim TMP_CMB = ar_views
                     ' The lookup table name is the column name up to the first space. For example,
                     ' "AR5 Pump Type" binds table AR5 and shows its third column, while the label
                     ' keeps the words after the space. A name with no space makes Left fail, and
@@ -659,29 +651,29 @@ Public Class AttributeGrabber
                     Dim chosen_table_str As String = Microsoft.VisualBasic.Left(DT_Attributes.Columns.Item(i).ToString, DT_Attributes.Columns.Item(i).ToString.IndexOf(" "))
                     For Each _table_pull As DataTable In ds.Tables
                         If _table_pull.TableName = chosen_table_str Then
-                            TMP_CMB.DisplayMember = _table_pull.Columns(2).ColumnName
-                            TMP_CMB.DataSource = _table_pull
+                            ar_views.DisplayMember = _table_pull.Columns(2).ColumnName
+                            ar_views.DataSource = _table_pull
                             Exit For
                         End If
                     Next
-                    AddHandler TMP_CMB.Leave, Sub() Commit_Data()
-                    Attributes.Controls.Add(TMP_CMB)
+                    AddHandler ar_views.Leave, Sub() Commit_Data()
+                    Attributes.Controls.Add(ar_views)
                     ' Binding selects the first lookup row once the combo is on the form. Setting
                     ' -1 clears that, so the stored text is shown instead of the first entry.
-                    TMP_CMB.SelectedIndex = -1
+                    ar_views.SelectedIndex = -1
                     If text_ = Nothing Then
-                        TMP_CMB.Text = Nothing
+                        ar_views.Text = Nothing
                     Else
-                        TMP_CMB.Text = text_
+                        ar_views.Text = text_
                     End If
                     ' Any AR2 column is always overwritten here, ignoring the stored value.
                     ' Selections starting "ST" get Treatment; all others get Transportation
                     ' Network.
-                    If TMP_CMB.Tag Like "AR2 *" Then
+                    If ar_views.Tag Like "AR2 *" Then
                         If Microsoft.VisualBasic.Left(Current_Selection, 2) = "ST" Then
-                            TMP_CMB.Text = "Treatment"
+                            ar_views.Text = "Treatment"
                         Else
-                            TMP_CMB.Text = "Transportation Network"
+                            ar_views.Text = "Transportation Network"
                         End If
                     End If
                 Else
@@ -695,17 +687,16 @@ Public Class AttributeGrabber
                         date_.ForeColor = Color.Gray
                         date_.Font = New Font("Microsoft Sans Serif", fontsz_normal, FontStyle.Bold)
                         date_.Tag = DT_Attributes.Columns.Item(i).ColumnName
-                        Dim TMP_dat = date_
                         If text_ = Nothing Then
-                            TMP_dat.Text = "dd/mm/yyyy"
+                            date_.Text = "dd/mm/yyyy"
                         ElseIf text_ = "dd/mm/yyyy" Then
                         Else
-                            TMP_dat.ForeColor = Color.Black
+                            date_.ForeColor = Color.Black
                         End If
-                        AddHandler TMP_dat.Click, AddressOf Date_selector
-                        AddHandler TMP_dat.Leave, Sub() Commit_Data()
-                        AddHandler TMP_dat.KeyPress, AddressOf Num_only
-                        Attributes.Controls.Add(TMP_dat)
+                        AddHandler date_.Click, AddressOf Date_selector
+                        AddHandler date_.Leave, Sub() Commit_Data()
+                        AddHandler date_.KeyPress, AddressOf Num_only
+                        Attributes.Controls.Add(date_)
                     Else
                         Dim Attr_Text As New TextBox
                         Attr_Text.Location = New Point(Posx, Posy + Posy_step / 4 * 1.1)
@@ -716,17 +707,16 @@ Public Class AttributeGrabber
                         Attr_Text.Font = New Font("Microsoft Sans Serif", fontsz_normal, FontStyle.Bold)
                         Attr_Text.BackColor = Color.FromArgb(140, 198, 63)
                         Attr_Text.Tag = DT_Attributes.Columns.Item(i).ColumnName
-                        Dim TMP_TXT = Attr_Text
-                        AddHandler TMP_TXT.Leave, Sub() Commit_Data()
+                        AddHandler Attr_Text.Leave, Sub() Commit_Data()
                         If Value_Type = "AN" Then
-                            AddHandler TMP_TXT.KeyPress, AddressOf AlphaNumeric
+                            AddHandler Attr_Text.KeyPress, AddressOf AlphaNumeric
                         ElseIf Value_Type = "A" Then
-                            AddHandler TMP_TXT.KeyPress, AddressOf Alpha_only
+                            AddHandler Attr_Text.KeyPress, AddressOf Alpha_only
                         ElseIf Value_Type = "N" Then
-                            AddHandler TMP_TXT.KeyPress, AddressOf Num_only
+                            AddHandler Attr_Text.KeyPress, AddressOf Num_only
                         Else
                         End If
-                        Attributes.Controls.Add(TMP_TXT)
+                        Attributes.Controls.Add(Attr_Text)
                     End If
                 End If
                 Attributes.Controls.Add(Attribute_Label)
@@ -749,14 +739,13 @@ Public Class AttributeGrabber
         Datetime_box.Format = DateTimePickerFormat.Custom
         Datetime_box.Visible = True
         Datetime_box.CustomFormat = "dd/MM/yyyy"
-        Dim Tmp_dat_caller = Datetime_box
-        AddHandler Tmp_dat_caller.ValueChanged, AddressOf Date_selected
+        AddHandler Datetime_box.ValueChanged, AddressOf Date_selected
         ' Validated fires when focus leaves the picker. Dispose_date then removes the first
         ' control named Dater.
-        AddHandler Tmp_dat_caller.Validated, Sub() Dispose_date()
-        Attributes.Controls.Add(Tmp_dat_caller)
-        Tmp_dat_caller.BringToFront()
-        Tmp_dat_caller.Select()
+        AddHandler Datetime_box.Validated, Sub() Dispose_date()
+        Attributes.Controls.Add(Datetime_box)
+        Datetime_box.BringToFront()
+        Datetime_box.Select()
         ' Alt+Down opens the calendar. It reaches the picker because the picker has just been
         ' selected.
         SendKeys.Send("%{DOWN}")
@@ -957,9 +946,8 @@ Public Class AttributeGrabber
             Switch.Height = DataView_.Height
             Switch.BackColor = SystemColors.ControlLight
             Switch.Location = New Point(_holdersender.Location.X - Switch.Width - 5, DataView_.Location.Y)
-            Dim Tmpbtn = Switch
-            AddHandler Tmpbtn.Click, AddressOf Page_button
-            Me.Controls.Add(Tmpbtn)
+            AddHandler Switch.Click, AddressOf Page_button
+            Me.Controls.Add(Switch)
 ' Reached directly when a Previous Page button already exists, so this handler adds at most one.
 ' The Next Page button is removed either way, and AttrList adds a new one if the page overflows
 ' again.
@@ -1017,7 +1005,7 @@ End_next_:  Me.Controls.Remove(_holdersender)                                   
 
         For i = attr_num To DT_Attributes.Columns.Count - 1
             Attr_Len = 100
-            If (selection)(0).Item(i).ToString = "M" Then
+            If selection(0).Item(i).ToString = "M" Then
                 Dim text_holder As String = sel_attributes(0).Item(DT_Attributes.Columns.Item(i).ColumnName).ToString
                 Dim Value_Restriction = "null"
                 Try
@@ -1029,7 +1017,7 @@ End_next_:  Me.Controls.Remove(_holdersender)                                   
                 Catch ex As Exception
                 End Try
                 AttrList(i, "*:", text_holder, Value_Restriction, Attr_Len)
-            ElseIf (selection)(0).Item(i).ToString = "O" Then
+            ElseIf selection(0).Item(i).ToString = "O" Then
                 Dim text_holder As String = sel_attributes(0).Item(DT_Attributes.Columns.Item(i).ColumnName).ToString
                 Dim Value_Restriction = "null"
                 Try
@@ -1054,8 +1042,7 @@ End_next_:  Me.Controls.Remove(_holdersender)                                   
         Dim _provider_and_source = "PROVIDER=Microsoft.Jet.OLEDB.4.0;" & datasource & " Extended Properties = 'Excel 8.0;HDR=YES;IMEX=1';"
         Try
             Attribute_holder.Clear()
-            Dim cn = New OleDbConnection(_provider_and_source)
-            Using cn
+            Using cn As New OleDbConnection(_provider_and_source)
                 cn.Open()
                 Dim query As String = "SELECT * FROM [Attribution$]"
                 Dim adp As OleDbDataAdapter = New OleDbDataAdapter(query, cn)
