@@ -27,13 +27,10 @@ Public Class DataGridPopUp
                             cbc.DisplayMember = table.Columns(2).ColumnName
                             cbc.DataSource = table
                             cbc.DisplayStyle = displaystyle
-                            Dim dgvCmb As DataGridViewComboBoxCell
-
-                            dgvCmb = cbc
                             ' The old value is kept as text and written back after the cell
                             ' becomes a combo box.
                             DataGridView1.Item(colIndex, j).Value = Nothing
-                            DataGridView1.Item(colIndex, j) = dgvCmb
+                            DataGridView1.Item(colIndex, j) = cbc
                             DataGridView1.Item(colIndex, j).Value = celValue
                         Next
                         Exit For
@@ -199,19 +196,19 @@ Public Class DataGridPopUp
         End Try
 
         Try
-            Dim Db_path As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;" 'Creates a hook to an access database
+            Dim provider As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;" 'Creates a hook to an access database
             ' Jet 4.0 runs only in a 32-bit process.
             Dim filepath As String = AppDomain.CurrentDomain.BaseDirectory & "Primary_Database.mdb"
-            Dim ds As String = "Data Source =" & filepath
-            Dim OleDbDataAdapter As OleDbDataAdapter
-            Dim DataSet As String = "SELECT Plant_No, Equip_Desc1, Equip_Desc2, Parent_Plant_No FROM Equip_Existing WHERE Site = ?"
-            Using connection As New OleDbConnection(Db_path & ds)
+            Dim source As String = "Data Source =" & filepath
+            Dim adapter As OleDbDataAdapter
+            Dim query As String = "SELECT Plant_No, Equip_Desc1, Equip_Desc2, Parent_Plant_No FROM Equip_Existing WHERE Site = ?"
+            Using connection As New OleDbConnection(provider & source)
                 Try
                     connection.Open()
-                    OleDbDataAdapter = New OleDbDataAdapter(DataSet, connection)
+                    adapter = New OleDbDataAdapter(query, connection)
                     ' OleDb binds parameters by position to "?", so the name is not used.
-                    OleDbDataAdapter.SelectCommand.Parameters.AddWithValue("@Site", site)
-                    OleDbDataAdapter.Fill(parent_table)
+                    adapter.SelectCommand.Parameters.AddWithValue("@Site", site)
+                    adapter.Fill(parent_table)
                 Catch ex As Exception
                     MsgBox(ex.Message)
                     RemoveHandler parents_check.Leave, AddressOf Leave_parent
@@ -243,8 +240,8 @@ Gotoit:
     Private Sub Alpha_only(sender As Object, e As KeyPressEventArgs)
         ' Backspace is always allowed.
         If Asc(e.KeyChar) <> Keys.Back Then
-            Dim accepted_digits As String = "abcdefghijklmnopqrstuvwxyz "
-            If accepted_digits.Contains(e.KeyChar.ToString.ToLower) = False Then
+            Dim accepted_keys As String = "abcdefghijklmnopqrstuvwxyz "
+            If accepted_keys.Contains(e.KeyChar.ToString.ToLower) = False Then
                 ' A zero char with Handled set drops the key.
                 e.KeyChar = ChrW(0)
                 e.Handled = True
@@ -254,8 +251,8 @@ Gotoit:
 
     Private Sub Num_only(sender As Object, e As KeyPressEventArgs)
         If Asc(e.KeyChar) <> Keys.Back Then
-            Dim accepted_digits As String = "0123456789.: "
-            If accepted_digits.Contains(e.KeyChar.ToString) = False Then
+            Dim accepted_keys As String = "0123456789.: "
+            If accepted_keys.Contains(e.KeyChar.ToString) = False Then
                 e.KeyChar = ChrW(0)
                 e.Handled = True
             End If
@@ -264,8 +261,8 @@ Gotoit:
 
     Private Sub AlphaNumeric(sender As Object, e As KeyPressEventArgs)
         If Asc(e.KeyChar) <> Keys.Back Then
-            Dim accepted_digits As String = "abcdefghijklmnopqrstuvwxyz0123456789-. "
-            If accepted_digits.Contains(e.KeyChar.ToString.ToLower) = False Then
+            Dim accepted_keys As String = "abcdefghijklmnopqrstuvwxyz0123456789-. "
+            If accepted_keys.Contains(e.KeyChar.ToString.ToLower) = False Then
                 e.KeyChar = ChrW(0)
                 e.Handled = True
             End If
