@@ -48,9 +48,9 @@ Public Class Export_Window
     Public AR27_T As New DataTable("AR27")
     Private Sub Export_Window_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        Dim c_blue As Color = Color.FromArgb(93, 151, 50)
+        Dim c_green As Color = Color.FromArgb(93, 151, 50)
         Dim c_white As Color = Color.FromArgb(230, 231, 232)
-        BackColor = c_blue
+        BackColor = c_green
 
         'Add Tables to Dataset
         ds.Tables.Add(AR1_T)
@@ -170,15 +170,13 @@ Public Class Export_Window
 
 
         'defining editbox value and adding text
-        Dim new_ebox As Label
-        new_ebox = ExportName
         ' The text is set before centering because the auto-sized label's width follows its text.
         ' ExportName.Text later serves as the table name and export file name, so lbl must be set
         ' before the form loads.
-        new_ebox.Text = lbl
+        ExportName.Text = lbl
 
         'centers the controls dynamically with current form
-        new_ebox.Location = New Point((Math.Round((Me.Width / 2) - (new_ebox.Width / 2))), new_ebox.Location.Y)
+        ExportName.Location = New Point((Math.Round((Me.Width / 2) - (ExportName.Width / 2))), ExportName.Location.Y)
 
         'center logo
         Logo.Location = New Point((Math.Round((Me.Width / 2) - (Logo.Width / 2))), Logo.Location.Y)
@@ -311,7 +309,7 @@ Public Class Export_Window
                                     ' with the invariant culture keeps the output independent of
                                     ' regional settings. On failure Disposal_Date is left as it
                                     ' was.
-                                    Dim today_date As Date = Convert.ToDateTime(Today.ToShortDateString.ToString)
+                                    Dim today_date As Date = Convert.ToDateTime(Today.ToShortDateString)
                                     Dim Tidy_Date As String = today_date.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
                                     Dim todayDateParse As Date = Date.ParseExact(Tidy_Date, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
                                     dispose_date = todayDateParse.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
@@ -336,8 +334,8 @@ Public Class Export_Window
                                 ' The attribute editor writes dates day-first (dd/MM/yyyy), read
                                 ' here whatever the machine's culture. Unparseable text is left
                                 ' unchanged.
-                                Dim dove As Date = Date.ParseExact(export_table(line)(search_column).ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
-                                date_format = dove.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
+                                Dim parsed_date As Date = Date.ParseExact(export_table(line)(search_column).ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
+                                date_format = parsed_date.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
                                 export_table(line)(search_column) = date_format
                             Catch ex As Exception
 
@@ -393,27 +391,27 @@ Public Class Export_Window
         Next tag_row
 
         ' assume that the values will always be renewed
-        For Each la_ro As DataRow In export_tbl.Rows
+        For Each tag_row As DataRow In export_tbl.Rows
             ' This appends one disposal row per source row whose Purpose is "Replace", after all
             ' main rows, so each replaced item yields a create row and a separate DI row. It needs
             ' the source columns "Purpose", "Equipment Number" and "Plant_no".
-            If la_ro("Purpose") = "Replace" Then
+            If tag_row("Purpose") = "Replace" Then
                 export_table.Rows.Add()
                 ' line is reused here as the index of the row just appended.
                 line = export_table.Rows.Count - 1
 
                 export_table(line)(0) = "M"
-                export_table(line)("Equip_No") = la_ro("Equipment Number")
+                export_table(line)("Equip_No") = tag_row("Equipment Number")
                 export_table(line)("Active_Flag") = "N"
                 export_table(line)("Costing_Flag") = "E"
                 export_table(line)("Equip_Status") = "DI"                                            'Dispose code
-                export_table(line)("Plant_No") = la_ro("Plant_no") + "-X1"
+                export_table(line)("Plant_No") = tag_row("Plant_no") + "-X1"
                 export_table(line)("ParentPlant") = "DI"
 
 
                 Dim dispose_date As String = Nothing
                 Try
-                    Dim today_date As Date = Convert.ToDateTime(Today.ToShortDateString.ToString)
+                    Dim today_date As Date = Convert.ToDateTime(Today.ToShortDateString)
                     Dim Tidy_Date As String = today_date.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
                     dispose_date = Date.ParseExact(Tidy_Date, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)
                     export_table(line)("Disposal_Date") = dispose_date
