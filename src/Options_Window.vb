@@ -46,23 +46,22 @@ Public Class Options_Window
         For Each X In Controls
             ' X is Object here, so the property reads and writes below are late-bound and depend
             ' on Option Strict Off.
-            Dim t = X
-            If t.GetType.GetProperty("Width").CanRead Then
+            If X.GetType.GetProperty("Width").CanRead Then
                 ' CInt rounds to nearest with ties to even: 216 x 0.95 = 205.2 gives 205, and 65 x
                 ' 0.95 = 61.75 gives 62.
-                t.Width = CInt(t.Width * xratio)
+                X.Width = CInt(X.Width * xratio)
             End If
-            If t.GetType.GetProperty("Height").CanRead Then
-                t.Height = CInt(t.Height * yratio)
+            If X.GetType.GetProperty("Height").CanRead Then
+                X.Height = CInt(X.Height * yratio)
             End If
-            If t.GetType.GetProperty("Top").CanRead Then
-                t.Top = CInt(t.Top * yratio)
+            If X.GetType.GetProperty("Top").CanRead Then
+                X.Top = CInt(X.Top * yratio)
             End If
-            If t.GetType.GetProperty("Left").CanRead Then
-                t.Left = CInt(t.Left * xratio)
+            If X.GetType.GetProperty("Left").CanRead Then
+                X.Left = CInt(X.Left * xratio)
             End If
-            If t.GetType.GetProperty("Font").CanRead Then
-                t.Font = New Font("Microsoft Sans Serif", fontsize, FontStyle.Regular)
+            If X.GetType.GetProperty("Font").CanRead Then
+                X.Font = New Font("Microsoft Sans Serif", fontsize, FontStyle.Regular)
             End If
         Next
 
@@ -363,9 +362,7 @@ Public Class Options_Window
 
         Next
 
-        ' Find_Saves has no declared return type, so its DataTable comes back as Object and must
-        ' be cast.
-        Dim saves As DataTable = CType(Find_Saves(), DataTable)
+        Dim saves As DataTable = Find_Saves()
         'Goes through each table in the primary database
 
         Using Connection As New OleDbConnection(db_Ellipse)
@@ -595,16 +592,16 @@ Public Class Options_Window
             GoTo Bad_file
         End If
 
-        Dim dt_tbls As DataTable = CType(Find_Saves(), DataTable)
+        Dim dt_tbls As DataTable = Find_Saves()
 
-        Dim missing_num As String = "Enter a name for the save for your reference: "
+        Dim prompt As String = "Enter a name for the save for your reference: "
 
-        Dim ellipseTag As String = InputBox(missing_num, "Save As", "", Location.X + Width / 2, Location.Y + Height / 2)
+        Dim saveName As String = InputBox(prompt, "Save As", "", Location.X + Width / 2, Location.Y + Height / 2)
 
         ' The duplicate-name check runs before the empty check; both return without writing
         ' anything.
         For Each row In dt_tbls.Rows
-            If row(2) = ellipseTag Then
+            If row(2) = saveName Then
                 MsgBox("Invalid Save; Save name already exists")
                 Exit Sub
             End If
@@ -612,11 +609,11 @@ Public Class Options_Window
 
         ' InputBox returns an empty string on Cancel, so Cancel ends here. Brackets are refused
         ' here because Bracket_Name would throw on them inside Load_save.
-        If ellipseTag = "" OrElse ellipseTag.IndexOfAny(New Char() {"["c, "]"c}) >= 0 Then
+        If saveName = "" OrElse saveName.IndexOfAny(New Char() {"["c, "]"c}) >= 0 Then
             MsgBox("Enter Valid Name")
             Exit Sub
         Else
-            If Load_save(dt2, ellipseTag, strDBConn) Then MsgBox("Save has been imported as: " & ellipseTag)
+            If Load_save(dt2, saveName, strDBConn) Then MsgBox("Save has been imported as: " & saveName)
             Exit Sub
         End If
 
@@ -676,7 +673,7 @@ Bad_file:
                 End Try
 
                 'and then to insert all the rows, inserts the datatable
-                'information into the table, called ellipseTag for reference.
+                'information into the table, called saveName for reference.
 
                 For Each row In dt.Rows
                     isql = "("
@@ -714,9 +711,9 @@ Bad_file:
         Dim strJetConn = "PROVIDER=Microsoft.Jet.OLEDB.4.0;"
         Dim strDBConn As String = Primary_Database
         Dim strConn As String = "Data Source =" & strDBConn
-        Dim selectQuery As String = strJetConn & strConn
+        Dim connectionString As String = strJetConn & strConn
 
-        Using Connection As New OleDbConnection(selectQuery)
+        Using Connection As New OleDbConnection(connectionString)
             Connection.Open()
 
             Using Command As New OleDbCommand
