@@ -321,8 +321,8 @@ Public Class Attribute_Load_Picker
     End Sub
     Private Sub Return_butt_Click(sender As Object, e As EventArgs)
 
-        Dim name As New Main_Menu
-        name.Show()
+        Dim menu As New Main_Menu
+        menu.Show()
         Me.Close()
     End Sub
     Private Sub Return_opts()

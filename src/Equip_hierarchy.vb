@@ -108,10 +108,9 @@ Public Class Equip_hierarchy
     Private Sub CB_typing(sender As Object, e As EventArgs) Handles Site_list.TextChanged
         Try
             If Not startup Then
-                Dim dt_temp As DataTable = Nothing
                 ' Clone copies only the columns, so the table starts empty and holds just the
                 ' matching rows.
-                dt_temp = dt_SiteNames.Clone()
+                Dim dt_temp As DataTable = dt_SiteNames.Clone()
 
                 If Is_Pick(Site_list) Then Exit Sub
                 With Site_list
@@ -120,9 +119,8 @@ Public Class Equip_hierarchy
                     .DroppedDown = True
                     ' The typed text is kept because binding replaces Text. It is restored below
                     ' with the caret at the end so typing can continue.
-                    Dim dt As String = String.Format("{0}", .Text)
-                    Dim drs() As DataRow = Nothing
-                    drs = dt_SiteNames.Select(String.Format("Site_Desc LIKE '*{0}*'", dt))
+                    Dim typed As String = .Text
+                    Dim drs() As DataRow = dt_SiteNames.Select(String.Format("Site_Desc LIKE '*{0}*'", typed))
                     For Each dr As DataRow In drs
                         dt_temp.ImportRow(dr)
                     Next
@@ -132,7 +130,7 @@ Public Class Equip_hierarchy
                     ' No row is preselected, so the typed text is not overwritten by the first
                     ' match.
                     .SelectedIndex = -1
-                    .Text = dt
+                    .Text = typed
                     .SelectionStart = .Text.Length
                     Me.Cursor = Cursors.Default
                     AddHandler Site_list.TextChanged, AddressOf CB_typing
@@ -155,8 +153,7 @@ Public Class Equip_hierarchy
         If Parent_ID = Nothing Then
             Try
                 dr = table.Select("Plant_No = '" & Site & "'")
-                Dim nN As String = Site
-                Dim child As TreeNode = nodes.Add(nN, Site & " || " & dr(0).Field(Of String)("Equip_Desc1"), 0)
+                Dim child As TreeNode = nodes.Add(Site, Site & " || " & dr(0).Field(Of String)("Equip_Desc1"), 0)
                 child.Tag = Site
                 AddNodes(child.Nodes, table, Site, Nothing)
             Catch ex As Exception

@@ -92,21 +92,21 @@ Public Class TagForm
 
         'Add new tree
         Try
-            Dim x_mirror As String = cmbSites.SelectedValue
-            If x_mirror Is Nothing Then
+            Dim site_code As String = cmbSites.SelectedValue
+            If site_code Is Nothing Then
                 ' InStr gives 0 when there is no "-", so iLength becomes -1 and Left throws; the
                 ' empty Catch below then leaves the tree empty. For "ABC-Main Plant", InStr is 4
                 ' and the site code is "ABC".
                 Dim iLength As Integer = InStr(cmbSites.Text, "-") - 1 'length of substring needed to be removed.
-                x_mirror = Microsoft.VisualBasic.Strings.Left(cmbSites.Text, iLength) 'removes substring.
+                site_code = Microsoft.VisualBasic.Strings.Left(cmbSites.Text, iLength) 'removes substring.
             End If
             Dim x_tempTable As System.Data.DataTable = dtExisting.Clone
-            Dim x_rows As DataRow() = dtExisting.Select(String.Format("Site = '{0}'", x_mirror))
+            Dim x_rows As DataRow() = dtExisting.Select(String.Format("Site = '{0}'", site_code))
             For Each row In x_rows
                 x_tempTable.ImportRow(row)
             Next
-            Dim sqlquery As String = "SELECT ID, Plant_No, Equip_Desc1, Equip_Desc2, Parent_Plant_No FROM Equip_Existing WHERE Site = '" & x_mirror & "'"
-            AddNodes(treAssets.Nodes, x_tempTable, Nothing, x_mirror)
+            Dim sqlquery As String = "SELECT ID, Plant_No, Equip_Desc1, Equip_Desc2, Parent_Plant_No FROM Equip_Existing WHERE Site = '" & site_code & "'"
+            AddNodes(treAssets.Nodes, x_tempTable, Nothing, site_code)
 
         Catch ex As Exception
 
@@ -117,19 +117,17 @@ Public Class TagForm
             ' Text changes are ignored until Load has finished binding the tables.
             If Initialised Then
                 'set variables to work
-                Dim dt_temp As System.Data.DataTable = Nothing
-                dt_temp = dtSite.Clone 'replicate function for datatable
+                Dim dt_temp As System.Data.DataTable = dtSite.Clone 'replicate function for datatable
                 If Is_Pick(cmbSites) Then Exit Sub
                 With cmbSites
                     ' The handler is detached so that resetting DataSource and Text below does not
                     ' re-enter this method.
                     RemoveHandler .TextChanged, AddressOf cmbSitesTyping 'remove handler for textchanged
                     .DroppedDown = True
-                    Dim sLook As String = String.Format("{0}", .Text) ' set look value as string using combo box text
-                    Dim rows As DataRow() = Nothing '' set value for  rows to evaluate
+                    Dim sLook As String = .Text ' set look value as string using combo box text
                     ' A '*' on both sides matches the text anywhere in Site_Desc. An empty text
                     ' matches every site.
-                    rows = dtSite.Select(String.Format("Site_Desc LIKE '*{0}*'", sLook)) 'look for like values in datatable & datasource (wildcards or astricks (*) act as multiple values)
+                    Dim rows As DataRow() = dtSite.Select(String.Format("Site_Desc LIKE '*{0}*'", sLook)) 'look for like values in datatable & datasource (wildcards or astricks (*) act as multiple values)
                     For Each row In rows 'cycle through each row creating a temp datatable
                         dt_temp.ImportRow(row)
                     Next
