@@ -25,7 +25,7 @@ Public Class AttributeTests
     End Function
 
     ''' <summary>
-    ''' J10: the save's plants grouped by type, fields marked M or O with key filters, the AR
+    ''' The save's plants grouped by type, fields marked M or O with key filters, the AR
     ''' look-up list and the date typed into the picker over its field; edits are saved back into
     ''' the save table.
     ''' </summary>
@@ -121,7 +121,7 @@ Public Class AttributeTests
     End Sub
 
     ''' <summary>
-    ''' J10: "Pick Parent" opens Parent_Picker in Attribution mode and the chosen plant becomes the
+    ''' "Pick Parent" opens Parent_Picker in Attribution mode and the chosen plant becomes the
     ''' parent; Return asks to save and goes back to the menu.
     ''' </summary>
     <Fact>
@@ -158,7 +158,7 @@ Public Class AttributeTests
     End Sub
 
     ''' <summary>
-    ''' J11: the table view shows AR columns as look-up cells across the window and greys the
+    ''' The table view shows AR columns as look-up cells across the window and greys the
     ''' attributes a type does not use; a parent that neither the save nor the database holds is
     ''' refused, one of the row's own site taken in any sort order; its edits reach the editor,
     ''' which shows and saves them.

@@ -32,7 +32,7 @@ Public Class BrowseTests
     End Sub
 
     ''' <summary>
-    ''' J18: the site's tree follows the parent links of Equip_Existing; a site typed in part and
+    ''' The site's tree follows the parent links of Equip_Existing; a site typed in part and
     ''' left is viewed.
     ''' </summary>
     <Fact>
@@ -69,7 +69,7 @@ Public Class BrowseTests
     End Sub
 
     ''' <summary>
-    ''' J19: the admin password, typed key by key with a correction, opens Admin_Options; other
+    ''' The admin password, typed key by key with a correction, opens Admin_Options; other
     ''' keys are dropped.
     ''' </summary>
     <Fact>
@@ -89,7 +89,7 @@ Public Class BrowseTests
     End Sub
 
     ''' <summary>
-    ''' J20: leaving the site box builds the site's asset tree; a selected tag fills the Selected
+    ''' Leaving the site box builds the site's asset tree; a selected tag fills the Selected
     ''' Tag box and its process and equipment, and "Add Child +" shows the child box.
     ''' </summary>
     <Fact>

@@ -36,7 +36,7 @@ Public Class ExportTests
     End Function
 
     ''' <summary>
-    ''' J12: the load sheet maps the save through Ref_AttributeRestriction with the status rules,
+    ''' The load sheet maps the save through Ref_AttributeRestriction with the status rules,
     ''' AR codes and yyyyMMdd dates, sorted by status, in "&lt;save&gt; Export.xls".
     ''' </summary>
     <Fact>
@@ -79,7 +79,7 @@ Public Class ExportTests
     End Sub
 
     ''' <summary>
-    ''' J13 then J17: the save is copied as sheet Tags of a chosen .xls, which Import reads back
+    ''' The save is copied as sheet Tags of a chosen .xls, which Import reads back
     ''' under a new name; a taken or empty name is refused.
     ''' </summary>
     <Fact>

@@ -67,7 +67,7 @@ Public Class GeneratorTests
     End Sub
 
     ''' <summary>
-    ''' J2: entries picked from the filtered lists, the next free number after the highest
+    ''' Entries picked from the filtered lists, the next free number after the highest
     ''' existing one, recorded three times, on a form that shows its controls.
     ''' </summary>
     <Fact>
@@ -177,7 +177,7 @@ Public Class GeneratorTests
     End Sub
 
     ''' <summary>
-    ''' J3: a search with several matches opens Search_Selection and the choice fills the search
+    ''' A search with several matches opens Search_Selection and the choice fills the search
     ''' box; the tag is recorded as Modify with the chosen match's parent after confirmation.
     ''' </summary>
     <Fact>
@@ -228,7 +228,7 @@ Public Class GeneratorTests
 
     ''' <summary>
     ''' Dispose asks about children and moves the tag and all its descendants out of the working
-    ''' list; removing the Dispose row puts the tag back. J4's remover mode runs the removal.
+    ''' list; removing the Dispose row puts the tag back. Remover mode runs the removal.
     ''' </summary>
     <Fact>
     Public Sub Dispose_with_children_and_undo()
@@ -257,7 +257,7 @@ Public Class GeneratorTests
     End Sub
 
     ''' <summary>
-    ''' J4: remover mode ("Resume") deletes each clicked tag; a removed new tag frees its number.
+    ''' Remover mode ("Resume") deletes each clicked tag; a removed new tag frees its number.
     ''' Removing a Modify tag only drops it from the list.
     ''' </summary>
     <Fact>
@@ -298,7 +298,7 @@ Public Class GeneratorTests
     End Sub
 
     ''' <summary>
-    ''' J5: the switch shows descriptions in place of tags, and back; a click on a description
+    ''' The switch shows descriptions in place of tags, and back; a click on a description
     ''' leaves the parent label as it was.
     ''' </summary>
     <Fact>
@@ -319,7 +319,7 @@ Public Class GeneratorTests
     End Sub
 
     ''' <summary>
-    ''' J6: "Change..." opens Parent_Picker with the site's equipment and the new tag; the chosen
+    ''' "Change..." opens Parent_Picker with the site's equipment and the new tag; the chosen
     ''' node becomes the tag's parent.
     ''' </summary>
     <Fact>
@@ -353,7 +353,7 @@ Public Class GeneratorTests
     End Sub
 
     ''' <summary>
-    ''' J7: Save names a new table that holds the tags; New reopens the generator, whose Load menu
+    ''' Save names a new table that holds the tags; New reopens the generator, whose Load menu
     ''' lists the save and replays it; Exit asks first; Return to Menu opens the menu.
     ''' </summary>
     <Fact>
@@ -423,7 +423,7 @@ Public Class GeneratorTests
     End Sub
 
     ''' <summary>
-    ''' J8: the autosave timer writes the tags under an AutoSave_ table, and a later tick leaves
+    ''' The autosave timer writes the tags under an AutoSave_ table, and a later tick leaves
     ''' only the newer one, which loads with the tags.
     ''' </summary>
     <Fact>
@@ -456,7 +456,7 @@ Public Class GeneratorTests
     End Sub
 
     ''' <summary>
-    ''' J9: the help items say when their files are not beside the program.
+    ''' The help items say when their files are not beside the program.
     ''' </summary>
     <Fact>
     Public Sub Help_files_missing()

@@ -7,7 +7,7 @@ Public Class OptionsTests
     End Function
 
     ''' <summary>
-    ''' J14: the equipment list and its date are emptied and copied from a workbook's sheets
+    ''' The equipment list and its date are emptied and copied from a workbook's sheets
     ''' ExistingEquip and Date, or from another database.
     ''' </summary>
     <Fact>
@@ -42,7 +42,7 @@ Public Class OptionsTests
     End Sub
 
     ''' <summary>
-    ''' J15: a confirmed delete drops the save and the list is rebuilt without it.
+    ''' A confirmed delete drops the save and the list is rebuilt without it.
     ''' </summary>
     <Fact>
     Public Sub Delete_a_save()
@@ -90,7 +90,7 @@ Public Class OptionsTests
     End Sub
 
     ''' <summary>
-    ''' J16: the save whose tags all stand in ApprovedTags is approved, past a save whose name has a
+    ''' The save whose tags all stand in ApprovedTags is approved, past a save whose name has a
     ''' space: kept tags join Equip_Existing under their actual numbers, disposed ones leave it, and
     ''' the save is rewritten as &lt;save&gt;_Approved.
     ''' </summary>

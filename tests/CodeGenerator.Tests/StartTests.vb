@@ -4,7 +4,7 @@ Public Class StartTests
     Inherits ScreenTest
 
     ''' <summary>
-    ''' J1: the program's own start opens Main_Menu; a screen's Return opens a new menu and closes
+    ''' The program's own start opens Main_Menu; a screen's Return opens a new menu and closes
     ''' itself, and the program ends with its last form.
     ''' </summary>
     <Fact>
