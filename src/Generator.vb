@@ -1125,13 +1125,13 @@ Public Class Generator
 
         Dim SQL As String = "SELECT * FROM [" & SavedTable_Name & "]"
 
-        Dim myStringQL As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;"
+        Dim ConnString As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;"
         Dim dbstring As String = Primary_Database
         Dim dbString2 As String = "Data Source =" & dbstring
 
         'Code opens database to acquire the saved tag list 
-        myStringQL &= dbString2
-        Using myConnection As New OleDbConnection(myStringQL)
+        ConnString &= dbString2
+        Using myConnection As New OleDbConnection(ConnString)
             myConnection.Open()
             Try
                 Dim adap As OleDbDataAdapter
@@ -1256,11 +1256,11 @@ Public Class Generator
     ''' exists in the database. Both reasons then replace every row of the table with Created_Tags.
     ''' </summary>
     Public Sub Access_Save(Table_Name As String, Reason As String)
-        Dim ms As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;"
+        Dim Provider As String = "PROVIDER=Microsoft.Jet.OLEDB.4.0;"
         Dim dbstring As String = Primary_Database
         Dim dbString2 As String = "Data Source =" & dbstring
 
-        Dim ConnString As String = ms & dbString2
+        Dim ConnString As String = Provider & dbString2
 
         If Reason = "New" Then
             'Code used to create new table and update to the list
@@ -1795,16 +1795,16 @@ ResumeRemover:
 
         Try
             Site_ = CType(Site_CB.SelectedValue, String)
-            Dim G As String
+            Dim TagPrefix As String
             ' Uses the same rule as Num_Button_Click, where a site code over five characters omits
             ' the process. Setting Search_Textbox clears verification through Edit_text.
             If Len(Site_) > 5 Then
-                G = Site_ & "-" & Equip_Acr
+                TagPrefix = Site_ & "-" & Equip_Acr
             Else
-                G = Site_ & "-" & Process_Code & "-" & Equip_Acr
+                TagPrefix = Site_ & "-" & Process_Code & "-" & Equip_Acr
             End If
-            E9TagLbl.Text = G
-            If startup = False Then Search_Textbox.Text = G
+            E9TagLbl.Text = TagPrefix
+            If startup = False Then Search_Textbox.Text = TagPrefix
         Catch ex As Exception
 
         End Try
@@ -1814,14 +1814,14 @@ ResumeRemover:
 
         Try
             Equip_Acr = CType(Equip_CB.SelectedValue, String)
-            Dim G As String
+            Dim TagPrefix As String
             If Len(Site_) > 5 Then
-                G = Site_ & "-" & Equip_Acr
+                TagPrefix = Site_ & "-" & Equip_Acr
             Else
-                G = Site_ & "-" & Process_Code & "-" & Equip_Acr
+                TagPrefix = Site_ & "-" & Process_Code & "-" & Equip_Acr
             End If
-            E9TagLbl.Text = G
-            If startup = False Then Search_Textbox.Text = G
+            E9TagLbl.Text = TagPrefix
+            If startup = False Then Search_Textbox.Text = TagPrefix
         Catch ex As Exception
 
         End Try
@@ -1830,14 +1830,14 @@ ResumeRemover:
 
         Try
             Process_Code = CType(Pro_CB.SelectedValue, String)
-            Dim G As String
+            Dim TagPrefix As String
             If Len(Site_) > 5 Then
-                G = Site_ & "-" & Equip_Acr
+                TagPrefix = Site_ & "-" & Equip_Acr
             Else
-                G = Site_ & "-" & Process_Code & "-" & Equip_Acr
+                TagPrefix = Site_ & "-" & Process_Code & "-" & Equip_Acr
             End If
-            E9TagLbl.Text = G
-            If startup = False Then Search_Textbox.Text = G
+            E9TagLbl.Text = TagPrefix
+            If startup = False Then Search_Textbox.Text = TagPrefix
         Catch ex As Exception
 
         End Try
